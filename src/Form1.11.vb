@@ -151,7 +151,7 @@ Partial Public Class Form1
         End Try
 
         Try
-            For Each user In kicked_user
+            For Each user As Object In kicked_user
                 If user(1) < Now Then
                     kicked_user.Remove(user)
                 End If

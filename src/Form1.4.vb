@@ -357,10 +357,10 @@ Partial Public Class Form1
 
         Dim MySettings As New QuickNDirtyXML.Settings
 
-        Me.Height = MySettings.GetSetting("Settings/FormHeight", Nothing)
-        Me.Width = MySettings.GetSetting("Settings/FormWidth", Nothing)
-        Me.Top = MySettings.GetSetting("Settings/FormX", Nothing)
-        Me.Left = MySettings.GetSetting("Settings/FormY", Nothing)
+        Me.Height = MySettings.GetSetting("Settings/FormHeight", Me.Height)
+        Me.Width = MySettings.GetSetting("Settings/FormWidth", Me.Width)
+        Me.Top = MySettings.GetSetting("Settings/FormX", Me.Top)
+        Me.Left = MySettings.GetSetting("Settings/FormY", Me.Left)
 
         TimeStartup = Now.AddYears(2)
 

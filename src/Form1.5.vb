@@ -89,7 +89,7 @@ Partial Public Class Form1
                     Else '// Doesn't exist' '
                         ' The position comes from the requester's entry in users_aw, matched on
                         ' index 3. If no entry matches, nothing is stored and no reply is sent.
-                        For Each user In users_aw
+                        For Each user As Object In users_aw
                             If user(3) = citizen Then
                                 Dim co As String = CalcCoords(user(5))
                                 ' Each point is a string array of {creator citizen number, name,
@@ -205,7 +205,7 @@ Partial Public Class Form1
                             ' Each entry there holds the citizen number at index 0 and the name at
                             ' index 1.
                             If chkNameDB.Checked = True Then
-                                For Each User In UsersArr
+                                For Each User As Object In UsersArr
                                     If User(0) = Item(0) Then
                                         ci = User(1)
                                         Exit For
