@@ -54,7 +54,7 @@ Partial Public Class Form1
                 For Each p As String In sPics
                     ' A String compared with an Integer is compared as a number, so an entry like
                     ' " 12" left by splitting "5, 12" still matches 12.
-                    If p = objectid Then
+                    If Val(p) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Flip Pictures" & Chr(34) & " has been disabled!")
                         chkPics.Checked = False
                         Exit Sub
@@ -62,7 +62,7 @@ Partial Public Class Form1
                 Next
 
                 For Each m As String In sMusic
-                    If m = objectid Then
+                    If Val(m) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Current Song" & Chr(34) & " has been disabled!")
                         chkSHOUTenable.Checked = False
                         Exit Sub
@@ -71,7 +71,7 @@ Partial Public Class Form1
 
 
                 For Each t As String In sDJ
-                    If t = objectid Then
+                    If Val(t) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Stream Title" & Chr(34) & " has been disabled!")
                         chkSHOUTdj.Checked = False
                         Exit Sub
@@ -104,7 +104,7 @@ Partial Public Class Form1
                 End Try
 
                 For Each p As String In sPics
-                    If p = objectid Then
+                    If Val(p) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Unable to find the object with ID: " & objectid & ". " & Chr(34) & "Flip Pictures" & Chr(34) & " has been disabled!")
                         chkPics.Checked = False
                         Exit Sub
@@ -112,7 +112,7 @@ Partial Public Class Form1
                 Next
 
                 For Each m As String In sMusic
-                    If m = objectid Then
+                    If Val(m) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Unable to find the object with ID: " & objectid & ". " & Chr(34) & "Current Song" & Chr(34) & " has been disabled!")
                         chkSHOUTenable.Checked = False
                         Exit Sub
@@ -121,7 +121,7 @@ Partial Public Class Form1
 
 
                 For Each t As String In sDJ
-                    If t = objectid Then
+                    If Val(t) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Unable to find the object with ID: " & objectid & ". " & Chr(34) & "Stream Title" & Chr(34) & " has been disabled!")
                         chkSHOUTdj.Checked = False
                         Exit Sub
@@ -169,7 +169,7 @@ Partial Public Class Form1
                 End Try
 
                 For Each p As String In sPics
-                    If p = objectid Then
+                    If Val(p) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Flip Pictures" & Chr(34) & " has been disabled!")
                         chkPics.Checked = False
                         Exit Sub
@@ -177,7 +177,7 @@ Partial Public Class Form1
                 Next
 
                 For Each m As String In sMusic
-                    If m = objectid Then
+                    If Val(m) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Current Song" & Chr(34) & " has been disabled!")
                         chkSHOUTenable.Checked = False
                         Exit Sub
@@ -186,7 +186,7 @@ Partial Public Class Form1
 
 
                 For Each t As String In sDJ
-                    If t = objectid Then
+                    If Val(t) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Stream Title" & Chr(34) & " has been disabled!")
                         chkSHOUTdj.Checked = False
                         Exit Sub
@@ -233,7 +233,7 @@ Partial Public Class Form1
                 Try
 
                     For Each p As String In sPics
-                        If p = objectid Then
+                        If Val(p) = objectid Then
                             Dim sAct As String = action
                             ' Everything from the first "picture" on is cut and replaced, and
                             ' earlier commands are kept. "create solid off, picture a.jpg" becomes
@@ -256,7 +256,7 @@ Partial Public Class Form1
                     Next
 
                     For Each m As String In sMusic
-                        If m = objectid Then
+                        If Val(m) = objectid Then
                             ' Music signs get the signtext field built in PrintDocument; DJ signs
                             ' get CurrentDJ.
                             ChangeObject(objectid, x, z, y, yaw, tilt, roll, model, action, signtext)
@@ -265,7 +265,7 @@ Partial Public Class Form1
                     Next
 
                     For Each t As String In sDJ
-                        If t = objectid Then
+                        If Val(t) = objectid Then
                             ChangeObject(objectid, x, z, y, yaw, tilt, roll, model, action, CurrentDJ)
                             Exit Sub
                         End If
@@ -311,7 +311,7 @@ Partial Public Class Form1
                 End Try
 
                 For Each p As String In sPics
-                    If p = objectid Then
+                    If Val(p) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Flip Pictures" & Chr(34) & " has been disabled!")
                         chkPics.Checked = False
                         Exit Sub
@@ -319,7 +319,7 @@ Partial Public Class Form1
                 Next
 
                 For Each m As String In sMusic
-                    If m = objectid Then
+                    If Val(m) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Current Song" & Chr(34) & " has been disabled!")
                         chkSHOUTenable.Checked = False
                         Exit Sub
@@ -328,7 +328,7 @@ Partial Public Class Form1
 
 
                 For Each t As String In sDJ
-                    If t = objectid Then
+                    If Val(t) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Stream Title" & Chr(34) & " has been disabled!")
                         chkSHOUTdj.Checked = False
                         Exit Sub
@@ -360,7 +360,7 @@ Partial Public Class Form1
                 End Try
 
                 For Each p As String In sPics
-                    If p = objectid Then
+                    If Val(p) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Unable to find the object with ID: " & objectid & ". " & Chr(34) & "Flip Pictures" & Chr(34) & " has been disabled!")
                         chkPics.Checked = False
                         Exit Sub
@@ -368,7 +368,7 @@ Partial Public Class Form1
                 Next
 
                 For Each m As String In sMusic
-                    If m = objectid Then
+                    If Val(m) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Unable to find the object with ID: " & objectid & ". " & Chr(34) & "Current Song" & Chr(34) & " has been disabled!")
                         chkSHOUTenable.Checked = False
                         Exit Sub
@@ -377,7 +377,7 @@ Partial Public Class Form1
 
 
                 For Each t As String In sDJ
-                    If t = objectid Then
+                    If Val(t) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Unable to find the object with ID: " & objectid & ". " & Chr(34) & "Stream Title" & Chr(34) & " has been disabled!")
                         chkSHOUTdj.Checked = False
                         Exit Sub

@@ -43,18 +43,71 @@ Public Class QueryTests
     <Fact>
     Public Sub ObjectQueryFillsTheGrid()
         Using w As New World()
-            w.Bot.TabControl1.SelectedTab = w.Bot.TabPage3
-            w.Bot.btnQuery.PerformClick()
-            Dim query As frmQuery = ChatBot.My.MyProject.Forms.frmQuery
+            Dim query = w.Query()
             Assert.Equal("testworld", query.txtWorld.Text)
-            query.Button1.PerformClick()
-            Dim until As Date = Now.AddSeconds(20)
-            While Not query.lblStatus.Text.StartsWith("Query complete") AndAlso Now < until
-                Person.Pump()
-            End While
             Assert.StartsWith("Query complete", query.lblStatus.Text)
-            Assert.True(query.dg.Rows.Count > 0)
+            Assert.Contains(query.dg.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(1).Value).Contains("pp16.rwx"))
             query.Close()
+        End Using
+    End Sub
+End Class
+
+Public Class SignTests
+
+    <Fact>
+    Public Sub StreamTitleIsWrittenOnOwnedSignsOnly()
+        Dim title As String = "DJ " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Using w As New World(files:={"BodyText.txt", "Stream Title: " & title})
+            w.Bot.txtSHOUTdjid.Text = "1002"
+            w.Bot.chkSHOUTdj.Checked = True
+            Assert.True(World.PumpUntil(Function() w.Bot.lblDJ.Text = title))
+            Assert.True(World.PumpUntil(Function() w.Query(title).lblStatus.Text.StartsWith("Query complete: 1 object found")))
+        End Using
+        Using w As New World(files:={"BodyText.txt", "Stream Title: not mine"})
+            w.Bot.txtSHOUTdjid.Text = "1004"
+            w.Bot.chkSHOUTdj.Checked = True
+            Assert.True(World.PumpUntil(Function() Not w.Bot.chkSHOUTdj.Checked))
+            Assert.Contains("Wrong owner of the Object ID: 1004", w.ErrorLog())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PicturesAreFlippedOnTheBoard()
+        Dim picture As String = Guid.NewGuid().ToString("N").Substring(0, 8) & ".jpg"
+        Using w As New World()
+            w.Bot.arr_pics.Add(picture)
+            w.Bot.txtPicsURL.Text = "http://files.example/pics/"
+            w.Bot.txtPicID.Text = "1003"
+            GetType(Form1).GetMethod("ChangePics", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(w.Bot, Nothing)
+            Assert.Equal("Showing picture: " & picture, w.Bot.lblPic.Text)
+            Dim query = w.Query()
+            Assert.Contains(query.dg.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(3).Value).Contains("create picture http://files.example/pics/" & picture))
+            query.Close()
+        End Using
+    End Sub
+End Class
+
+Public Class UpdateTests
+
+    <Fact>
+    Public Sub CheckForUpdatesFetchesTheCitizenListAndSaysWhenNothingIsNewer()
+        Using w As New World(login:=False)
+            w.Bot.chkUsersDB.Checked = True
+            Assert.Equal(1, World.AnswerMessageBoxes(Sub() w.Bot.Button3.PerformClick()))
+            Assert.Contains("101 Bob", File.ReadAllText(Path.Combine(World.Folder, "Users.txt")))
+            Assert.True(w.Bot.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub StartupEntryFollowsTheCheckBox()
+        Dim config As String = If(Environment.GetEnvironmentVariable("XDG_CONFIG_HOME"), Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".config"))
+        Dim entry As String = Path.Combine(config, "autostart", Path.GetFileNameWithoutExtension(Application.ExecutablePath) & ".desktop")
+        Using w As New World(login:=False)
+            w.Bot.chkLoadStartup.Checked = True
+            Assert.True(File.Exists(entry))
+            w.Bot.chkLoadStartup.Checked = False
+            Assert.False(File.Exists(entry))
         End Using
     End Sub
 End Class

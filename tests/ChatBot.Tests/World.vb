@@ -108,7 +108,7 @@ Public Class World
     Public Shared ReadOnly Folder As String = Application.StartupPath
 
     Public Sub New(Optional login As Boolean = True, Optional files As String() = Nothing, Optional keepSettings As Boolean = False)
-        For Each f In {"Admins.txt", "BuildRights.txt", "EjectRights.txt", "JumpPoints.ini", "users.ini", "filter.txt", "Eject_Log.txt", "Error_Log.txt"}
+        For Each f In {"Admins.txt", "BuildRights.txt", "EjectRights.txt", "JumpPoints.ini", "users.ini", "filter.txt", "Eject_Log.txt", "Error_Log.txt", "BodyText.txt", "Users.txt"}
             File.Delete(Path.Combine(Folder, f))
         Next
         If Not keepSettings Then File.Delete(Path.Combine(Folder, "Settings.xml"))
@@ -160,6 +160,26 @@ Public Class World
             p.Lines.Clear()
         End SyncLock
         Return p
+    End Function
+
+    ''' <summary>Pumps the bot until done() holds; returns whether it did in time.</summary>
+    Public Shared Function PumpUntil(done As Func(Of Boolean), Optional seconds As Integer = 20) As Boolean
+        Dim until As Date = Now.AddSeconds(seconds)
+        While Not done() AndAlso Now < until
+            Person.Pump()
+        End While
+        Return done()
+    End Function
+
+    ''' <summary>Runs frmQuery's 3x3 query from the Misc tab, as a user does; returns the window when done.</summary>
+    Friend Function Query(Optional description As String = "") As frmQuery
+        Bot.TabControl1.SelectedTab = Bot.TabPage3
+        Bot.btnQuery.PerformClick()
+        Dim window As frmQuery = ChatBot.My.MyProject.Forms.frmQuery
+        window.txtDescription.Text = description
+        window.Button1.PerformClick()
+        PumpUntil(Function() window.lblStatus.Text.StartsWith("Query complete"))
+        Return window
     End Function
 
     ''' <summary>Tail of the program's error log.</summary>
