@@ -53,11 +53,6 @@ Partial Public Class Form1
                             citizen_type = UserAW(4)
                             _country = CalcCoords(UserAW(5))
                             _data = UserAW(16)
-                            ' Both flags are replaced from the entry. A name with no match leaves
-                            ' I_P empty and returns early, so the passed-in values never reach the
-                            ' reply.
-                            EJECT = UserAW(8)
-                            PS = UserAW(15)
                             Exit For
 
                         End If
@@ -226,16 +221,16 @@ Partial Public Class Form1
             If EJECT = True Then
 
                 If default_citizen_nr <> citizen_type Then
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", Privs: " & citizen_type & whisper & ", " & bol & ", Session: " & session & ", IP: " & I_P & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", Privs: " & citizen_type & whisper & ", " & bol & ", Session: " & num & ", IP: " & I_P & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
                 Else
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", " & bol & ", Session: " & session & ", IP: " & I_P & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", " & bol & ", Session: " & num & ", IP: " & I_P & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
                 End If
 
             ElseIf PS = True Then
                 If default_citizen_nr <> citizen_type Then
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", Privs: " & citizen_type & whisper & ", " & bol & ", Session: " & session & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", Privs: " & citizen_type & whisper & ", " & bol & ", Session: " & num & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
                 Else
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", " & bol & ", Session: " & session & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", " & bol & ", Session: " & num & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
                 End If
             End If
 

@@ -192,6 +192,9 @@ Public Class CommandTests
             Assert.Equal("whisper [Greeter]: Alice whispers: see you later", bob.WaitFor("whisper"))
             Assert.False(carol.Got("see you later"))
             alice.Ask("<info Bob", "Searching info on Bob")
+            Dim info = alice.WaitFor("Name: Bob")
+            Assert.Contains("Citizen #: 101", info)
+            Assert.Contains("Session: " & bob.Session & ", IP: 10.1.2.4, Country: Sweden (SE)", info)
             Assert.Contains("not allowed", bob.Ask("<info Alice", "allowed"))
         End Using
     End Sub
