@@ -81,7 +81,7 @@ Partial Public Class Form1
                 End If
                 If Not chkOptionsDisabled.Checked Then list &= ", chat local, chat global"
                 If chkMute.Checked And Not chkOptionsDisabled.Checked Then list &= ", mute NAME, unmute NAME"
-                If chkWhisper.Checked Then list &= ", whisper NAME TEXT"
+                If bol_AllowWhisper Then list &= ", whisper NAME TEXT"
                 If ps Then list &= ", pshide"
                 If (eject Or ps) And Not chkOptionsDisabled.Checked Then list &= ", info NAME"
                 If chkAllowEject.Checked And (eject Or (ps And CheckBox1.Checked And CheckBox2.Checked)) Then list &= ", eject MINUTES NAME"
@@ -190,7 +190,7 @@ Partial Public Class Form1
                 For Each row In users_aw
                     If (args & " ").ToLower.StartsWith(row(0).ToLower & " ") AndAlso (target Is Nothing OrElse row(0).Length > target(0).Length) Then target = row
                 Next
-                If Not chkWhisper.Checked Then
+                If Not bol_AllowWhisper Then
                     BotReply(session, switchedOff)
                 ElseIf target Is Nothing OrElse Trim(args.Substring(target(0).Length)) = Nothing Then
                     BotReply(session, "Usage: " & str_prefix & "whisper NAME TEXT")
@@ -235,7 +235,7 @@ Partial Public Class Form1
                         End If
                         BotReply(session, target(0) & " is ejected for " & arg1 & " minutes.")
                     End If
-                    If chkLogEject.Checked Then
+                    If bol_LogEject Then
                         Dim log As New StreamWriter(Application.StartupPath & "\Eject_Log.txt", True)
                         log.WriteLine(Now & " - " & speaker(0) & " ejected " & target(0) & " for " & arg1 & " minutes (" & TimeVRT() & " VRT)")
                         log.Close()
@@ -327,13 +327,13 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Sends one reply with the info colour, bold and italics and the bot-name / tab prefix rule
-    ''' that JumpCreate and the other commands use.
+    ''' Sends one message with the bot-name / tab prefix rule that JumpCreate and the other
+    ''' commands use, in the info colour, bold and italics, or in the entry messages' ones.
     ''' </summary>
-    Private Sub BotReply(ByVal session As Integer, ByVal text As String)
-        greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
-        greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
-        greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
+    Private Sub BotReply(ByVal session As Integer, ByVal text As String, Optional ByVal entry As Boolean = False)
+        greeterAW.Attributes.ConsoleBold = IIf(entry, bol_BoldBotEntry, bol_BoldBotInfo)
+        greeterAW.Attributes.ConsoleItalics = IIf(entry, bol_ItalicBotEntry, bol_ItalicBotInfo)
+        greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(IIf(entry, BotColor, BotColorInfo))
         If bol_botname = True Then
             greeterAW.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & text
         ElseIf bol_Tab = True Then
@@ -392,19 +392,7 @@ Partial Public Class Form1
                 ElseIf row(15) = True And chkAnnounceNewUsers.Checked And bol_AnnounceAll = False Then
                     send = name.Contains(Chr(34))
                 End If
-                If send Then
-                    greeterAW.Attributes.ConsoleBold = bol_BoldBotEntry
-                    greeterAW.Attributes.ConsoleItalics = bol_ItalicBotEntry
-                    greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColor)
-                    If bol_botname = True Then
-                        greeterAW.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & text
-                    ElseIf bol_Tab = True Then
-                        greeterAW.Attributes.ConsoleMessage = vbTab & text
-                    Else
-                        greeterAW.Attributes.ConsoleMessage = text
-                    End If
-                    greeterAW.ConsoleMessage(CInt(row(1)))
-                End If
+                If send Then BotReply(CInt(row(1)), text, True)
             Next
         Catch ex As Exception
             WriteLog("Error_Log.txt", "AvatarDelete - " & ex.Message)
