@@ -36,7 +36,8 @@ Partial Public Class Form1
 
             If str_prefix <> Nothing AndAlso message.StartsWith(str_prefix) Then
                 ChatCommand(speaker, Trim(message.Substring(str_prefix.Length)))
-            ElseIf bot_chat = True Then
+            ElseIf bot_chat = True And sender.Attributes.ChatType <> 2 Then
+                ' A whisper to the bot (type 2) is not plain chat and is not passed on.
                 RelayChat(speaker, message)
             End If
         Catch ex As Exception
@@ -64,10 +65,11 @@ Partial Public Class Form1
         Dim rest As String = Nothing
         If words.Length > 1 Then rest = Trim(args.Substring(words(1).Length))
 
-        Dim eject As Boolean = speaker(8) = True Or arr_eject.Contains(CStr(privilege))
+        ' The lists hold numbers as typed; they are compared as numbers, as AW_OnEventAvatarAdd does.
+        Dim eject As Boolean = speaker(8) = True Or arr_eject.Cast(Of Object).Any(Function(n) Val(n) = privilege)
         Dim ps As Boolean = speaker(15) = True
-        Dim admin As Boolean = arr_admins.Contains(CStr(citizen)) Or (privilege = 1 And chkAwiAdmin.Checked)
-        Dim builder As Boolean = arr_BuildRights.Contains(CStr(privilege))
+        Dim admin As Boolean = arr_admins.Exists(Function(n) Val(n) = citizen) Or (privilege = 1 And chkAwiAdmin.Checked)
+        Dim builder As Boolean = arr_BuildRights.Exists(Function(n) Val(n) = privilege)
         Dim tourist As Boolean = citizen = 0
         Dim notAllowed As String = "You are not allowed to use that command!"
         Dim switchedOff As String = "That command is switched off!"
@@ -356,8 +358,9 @@ Partial Public Class Form1
         Return New INI(Application.StartupPath & "\users.ini")
     End Function
 
-    ''' <summary>users.ini keys: "[" and "]" written as "&&" and "%%", as AW_OnEventAvatarAdd reads them.</summary>
+    ''' <summary>users.ini keys: in names that start with "[", "[" and "]" are written as "&&" and "%%", as AW_OnEventAvatarAdd reads them.</summary>
     Private Function IniKey(ByVal name As String) As String
+        If Not name.StartsWith("[") Then Return name
         Return name.Replace("[", "&&").Replace("]", "%%")
     End Function
 
@@ -385,7 +388,7 @@ Partial Public Class Form1
             For Each row In users_aw
                 ' The same recipients, in the same order of checks, as AW_OnCallbackAddress.
                 Dim send As Boolean = bol_AnnounceAll
-                If row(8) = True Or (arr_eject.Contains(row(4)) And Not row(9) = True And bol_AnnounceAll = False) Then
+                If row(8) = True Or (arr_eject.Cast(Of Object).Any(Function(n) Val(n) = Val(row(4))) And Not row(9) = True And bol_AnnounceAll = False) Then
                     send = bol_AnnounceEject
                 ElseIf row(15) = True And Not row(9) = True And bol_AnnouncePS = True And bol_AnnounceAll = False Then
                     send = True
@@ -403,9 +406,10 @@ Partial Public Class Form1
 
 #Region "VRT"
 
-    ''' <summary>Reads the universe's clock once and keeps its offset to the local clock.</summary>
+    ''' <summary>Reads the universe's clock once and keeps its offset to the local clock; without a reading (a failed login) the offset stays.</summary>
     Private Sub UniTime()
         Try
+            If greeterAW.Attributes.UniverseTime = 0 Then Exit Sub
             Dim universe As DateTime = New DateTime(1969, 12, 31, 22, 0, 0).AddSeconds(greeterAW.Attributes.UniverseTime)
             UniOffset = (universe - Now).TotalSeconds
         Catch ex As Exception

@@ -7,7 +7,7 @@ here=$(cd "$(dirname "$0")" && pwd)
 exe=$here/Universe/bin/Debug/net48/Universe.exe
 log=${UNIVERSE_LOG:-/tmp/universe.log}
 pidfile=${UNIVERSE_PID:-/tmp/universe.pid}
-hosts="auth.activeworlds.com api.ipstack.com bot-host.example files.example geolite.maxmind.com updates.example"
+hosts="auth.activeworlds.com api.ipstack.com bot-host.example files.example geolite.maxmind.com"
 
 running() { [ -f "$pidfile" ] && kill -0 "$(cat "$pidfile")" 2>/dev/null; }
 answers() { (exec 3<>/dev/tcp/127.0.0.1/6670) 2>/dev/null; }

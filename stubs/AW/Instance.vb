@@ -373,6 +373,9 @@ Namespace AW
         ' Raises the events that arrived for every live instance, on this thread, for ms milliseconds
         ' (at least once).
         Public Shared Sub Wait(ms As Integer)
+            ' A handler that pumps messages (DoEvents) can reach Wait again; that inner call raises nothing.
+            If waiting Then Return
+            waiting = True
             Dim deadline = DateTime.Now.AddMilliseconds(ms)
             Do
                 Dim all As Instance()
@@ -385,7 +388,10 @@ Namespace AW
                 If DateTime.Now >= deadline Then Exit Do
                 Thread.Sleep(10)
             Loop
+            waiting = False
         End Sub
+
+        <ThreadStatic> Private Shared waiting As Boolean
     End Class
 
 End Namespace

@@ -8,14 +8,9 @@ Namespace AW
         CellSequence = 100
         CellX
         CellZ
-        ChatMessage
-        ChatSession
-        ChatType
         ConsoleBlue
         ConsoleGreen
         ConsoleRed
-        EjectDuration
-        EjectSession
         LoginName
         LoginOwner
         LoginPrivilegePassword
@@ -30,7 +25,6 @@ Namespace AW
         ObjectY
         ObjectZ
         QueryComplete
-        UniverseTime
         WorldEminentDomainRight = 51
         AVDomain = 51
         WorldPublicSpeakerRight = 60

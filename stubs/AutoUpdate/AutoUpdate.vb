@@ -89,7 +89,7 @@ Namespace AutoUpdate
                     ' Not an assembly: compared by time below.
                 End Try
             End If
-            Dim localStamp As String = File.GetLastWriteTime(target).ToString("yyyyMMddHHmmss", CultureInfo.InvariantCulture)
+            Dim localStamp As String = File.GetLastWriteTimeUtc(target).ToString("yyyyMMddHHmmss", CultureInfo.InvariantCulture)
             Return remoteVersion.Length = localStamp.Length AndAlso String.CompareOrdinal(remoteVersion, localStamp) > 0
         End Function
 
@@ -113,7 +113,7 @@ Namespace AutoUpdate
             ' A timestamped file gets the manifest's time, so that it is not taken as older next time.
             Dim stamp As Date
             If Date.TryParseExact(remoteVersion, "yyyyMMddHHmmss", CultureInfo.InvariantCulture, DateTimeStyles.None, stamp) Then
-                File.SetLastWriteTime(target, stamp)
+                File.SetLastWriteTimeUtc(target, stamp)
             End If
         End Sub
 

@@ -321,7 +321,7 @@ Module Universe
                     ElseIf Not HasRight("botrights", c.Owner) Then
                         rc = Result.IERROR_LOGIN_OWNER_NO_BOT_RIGHTS
                     Else
-                        c.GlobalMode = text("EnterGlobal") = "True"
+                        c.GlobalMode = text("EnterGlobal") = "True" AndAlso HasRight("caretakers", c.Owner)
                         extra = WorldFields(c)
                         If Not c.InWorld Then
                             For Each o In Present()
@@ -437,6 +437,8 @@ Module Universe
                         complete = False
                     Else
                         sent = True
+                        ' The sector's number goes out even when it holds no objects any more.
+                        c.Send("data" & Wire.Field("event", "EventCellBegin") & Wire.Field("CellX", (sx + dx) * 8) & Wire.Field("CellZ", (sz + dz) * 8) & Wire.Field("CellSequence", current))
                         Dim cell = ""
                         For Each o In Objects.Where(Function(z) SectorKey(z) = key).OrderBy(Function(z) CellOf(z.Z)).ThenBy(Function(z) CellOf(z.X))
                             If cell <> CellOf(o.X) & "," & CellOf(o.Z) Then

@@ -52,11 +52,11 @@ Public Class ChatTests
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             alice.Send("say hello")
-            Assert.Equal("console -- 000000 Alice:" & vbTab & "hello", bob.WaitFor("Alice:"))
+            Assert.Equal("console -- 000000 Alice:" & vbTab & "hello", bob.WaitFor("Alice:" & vbTab))
             Assert.Contains("Your chat color is set to Red.", alice.Ask("<color red", "color"))
             Assert.Contains("Unknown color!", alice.Ask("<color blurple", "color"))
             alice.Send("say darn it")
-            Assert.Equal("console -- FF0000 Alice:" & vbTab & "**** it", bob.WaitFor("Alice:"))
+            Assert.Equal("console -- FF0000 Alice:" & vbTab & "**** it", bob.WaitFor("Alice:" & vbTab))
             Assert.Contains("Color", File.ReadAllText(Path.Combine(World.Folder, "users.ini")))
         End Using
     End Sub
@@ -68,6 +68,7 @@ Public Class ChatTests
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             Dim carol = w.Join("Carol 102 102 10.1.2.5")
             bob.Send("move 500000 0 500000 0")
+            bob.Got("", 0.5)
             Assert.Contains("Your chat is set to locally.", alice.Ask("<chat local", "chat is set"))
             alice.Send("say psst")
             carol.WaitFor("Alice:" & vbTab & "psst")
@@ -104,7 +105,7 @@ Public Class ChatTests
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             alice.Ask("<eject 5 Bob", "Bob is muted for 5 minutes.")
             bob.Ask("say hi", "You are muted")
-            Assert.False(alice.Got("Bob:"))
+            Assert.False(alice.Got("Bob:" & vbTab))
         End Using
     End Sub
 
@@ -114,10 +115,10 @@ Public Class ChatTests
             Dim carol = w.Join("Carol 102 102 10.1.2.5")
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             carol.Send("say loud")
-            Assert.StartsWith("console B-", bob.WaitFor("Carol:"))
+            Assert.StartsWith("console B-", bob.WaitFor("Carol:" & vbTab))
             carol.Ask("<pshide", "You have bold chat turned off.")
             carol.Send("say quiet")
-            Assert.StartsWith("console --", bob.WaitFor("Carol:"))
+            Assert.StartsWith("console --", bob.WaitFor("Carol:" & vbTab))
             Assert.Contains("not allowed", bob.Ask("<pshide", "allowed"))
         End Using
     End Sub
@@ -205,17 +206,17 @@ Public Class CommandTests
             w.Bot.chkAllowBuild.Checked = True
             w.Bot.chkAllowAdminBuild.Checked = True
             Dim admin = w.Join("Admin 1 1 10.1.2.1")
-            Dim bob = w.Join("Bob 101 101 10.1.2.4")
-            For Each line In {"<reboot", "<errors", "<builders", "<jumps all", "<builder add 101"}
-                Assert.Contains("not allowed", bob.Ask(line, "allowed"))
+            Dim carol = w.Join("Carol 102 102 10.1.2.5")
+            For Each line In {"<reboot", "<errors", "<builders", "<jumps all", "<builder add 102", "<build"}
+                Assert.Contains("not allowed", carol.Ask(line, "allowed"))
             Next
-            Assert.Contains("not allowed", bob.Ask("<build", "allowed"))
-            admin.Ask("<builder add 101", "Build rights for 101 added.")
-            Assert.Contains("101", File.ReadAllLines(Path.Combine(World.Folder, "BuildRights.txt")))
-            Assert.DoesNotContain("not allowed", bob.Ask("<build", "console"))
+            admin.Ask("<builder add 102", "Build rights for 102 added.")
+            Assert.Contains("102", File.ReadAllLines(Path.Combine(World.Folder, "BuildRights.txt")))
+            carol.Ask("<build", "You can now build again!")
+            carol.Ask("<build", "You are already added to build rights!")
             admin.Ask("<jumps all", "All jump points created in the bot:")
-            admin.Ask("<builder delete 101", "Build rights for 101 deleted.")
-            Assert.DoesNotContain("101", File.ReadAllLines(Path.Combine(World.Folder, "BuildRights.txt")))
+            admin.Ask("<builder delete 102", "Build rights for 102 deleted.")
+            Assert.DoesNotContain("102", File.ReadAllLines(Path.Combine(World.Folder, "BuildRights.txt")))
         End Using
     End Sub
 

@@ -61,7 +61,10 @@ Public Class SignTests
             w.Bot.txtSHOUTdjid.Text = "1002"
             w.Bot.chkSHOUTdj.Checked = True
             Assert.True(World.PumpUntil(Function() w.Bot.lblDJ.Text = title))
-            Assert.True(World.PumpUntil(Function() w.Query(title).lblStatus.Text.StartsWith("Query complete: 1 object found")))
+            World.PumpUntil(Function() False, 1)
+            Dim query = w.Query(title)
+            Assert.StartsWith("Query complete: 1 object found", query.lblStatus.Text)
+            query.Close()
         End Using
         Using w As New World(files:={"BodyText.txt", "Stream Title: not mine"})
             w.Bot.txtSHOUTdjid.Text = "1004"
