@@ -52,8 +52,9 @@ Partial Public Class Form1
                 ' exits. An ID entered in more than one box only affects the first of these
                 ' features.
                 For Each p As String In sPics
-                    ' A String compared with an Integer is compared as a number, so an entry like
-                    ' " 12" left by splitting "5, 12" still matches 12.
+                    ' Val reads each entry as a number: an entry like " 12" left by splitting
+                    ' "5, 12" still matches 12, and the empty entry of an empty ID box gives 0
+                    ' where comparing the String itself would throw.
                     If Val(p) = objectid Then
                         WriteLog("Error_Log.txt", "Change Signs - Wrong owner of the Object ID: " & objectid & ". " & Chr(34) & "Flip Pictures" & Chr(34) & " has been disabled!")
                         chkPics.Checked = False

@@ -359,8 +359,8 @@ Partial Public Class Form1
 
         Me.Height = MySettings.GetSetting("Settings/FormHeight", Me.Height)
         Me.Width = MySettings.GetSetting("Settings/FormWidth", Me.Width)
-        Me.Top = MySettings.GetSetting("Settings/FormX", Me.Top)
-        Me.Left = MySettings.GetSetting("Settings/FormY", Me.Left)
+        Me.Top = MySettings.GetSetting("Settings/FormX", Nothing)
+        Me.Left = MySettings.GetSetting("Settings/FormY", Nothing)
 
         TimeStartup = Now.AddYears(2)
 

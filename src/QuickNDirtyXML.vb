@@ -7,9 +7,8 @@ Namespace QuickNDirtyXML
 
     Public Class Settings
 
-        ' Several Settings objects may be alive at once (and on other threads), so each call reads
-        ' the file anew and each write saves at once.
-        Private Shared ReadOnly FileLock As New Object
+        ' Each call reads the file anew and each write saves at once, so several Settings objects
+        ' may be alive at once.
         Private ReadOnly m_FileName As String = System.IO.Path.Combine(Application.StartupPath, "Settings.xml")
 
         ''' <summary>
@@ -17,47 +16,30 @@ Namespace QuickNDirtyXML
         ''' The caller's implicit conversion turns the text back into a Boolean, Integer or Date.
         ''' </summary>
         Public Function GetSetting(ByVal path As String, ByVal defaultValue As Object) As Object
-            SyncLock FileLock
-                Dim node As XmlNode = FindNode(LoadDocument(), path, False)
-                If node Is Nothing Then
-                    Return defaultValue
-                End If
-                Return node.InnerText
-            End SyncLock
+            Dim node As XmlNode = FindNode(LoadDocument(), path, False)
+            If node Is Nothing Then
+                Return defaultValue
+            End If
+            Return node.InnerText
         End Function
 
         ''' <summary>
         ''' Stores value under path and saves the file. Missing elements (and the file) are created.
         ''' </summary>
         Public Sub PutSetting(ByVal path As String, ByVal value As Object)
-            SyncLock FileLock
-                Dim doc As XmlDocument = LoadDocument()
-                Dim element As XmlElement = DirectCast(FindNode(doc, path, True), XmlElement)
-                element.InnerText = ToText(value)
-                If element.InnerText = "" Then
-                    element.IsEmpty = True
-                End If
-
-                ' Written to a temporary file first, so that a reader never sees half a file.
-                Dim tempName As String = m_FileName & ".tmp"
-                doc.Save(tempName)
-                If System.IO.File.Exists(m_FileName) Then
-                    System.IO.File.Replace(tempName, m_FileName, Nothing)
-                Else
-                    System.IO.File.Move(tempName, m_FileName)
-                End If
-            End SyncLock
+            Dim doc As XmlDocument = LoadDocument()
+            Dim element As XmlElement = DirectCast(FindNode(doc, path, True), XmlElement)
+            element.InnerText = ToText(value)
+            If element.InnerText = "" Then
+                element.IsEmpty = True
+            End If
+            doc.Save(m_FileName)
         End Sub
 
         Private Function LoadDocument() As XmlDocument
             Dim doc As New XmlDocument
             If System.IO.File.Exists(m_FileName) Then
-                Try
-                    doc.Load(m_FileName)
-                Catch ex As XmlException
-                    ' A damaged file counts as empty.
-                    doc = New XmlDocument
-                End Try
+                doc.Load(m_FileName)
             End If
             Return doc
         End Function

@@ -51,7 +51,7 @@ Namespace AutoUpdate
             Return "[Desktop Entry]" & vbLf &
                 "Type=Application" & vbLf &
                 "Name=" & ProgramName() & vbLf &
-                "Exec=mono """ & quoted & """" & vbLf &
+                "Exec=env MONO_IOMAP=all mono """ & quoted & """" & vbLf &
                 "Path=" & Application.StartupPath & vbLf &
                 "X-GNOME-Autostart-enabled=true" & vbLf
         End Function

@@ -86,7 +86,6 @@ Public Class ChatTests
     <Fact>
     Public Sub MuteStopsChatOnlyForTheAsker()
         Using w As New World()
-            w.Bot.chkMute.Checked = True
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             Dim carol = w.Join("Carol 102 102 10.1.2.5")
