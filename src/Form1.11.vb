@@ -184,6 +184,7 @@ Partial Public Class Form1
 
                     Dim response As WebResponse = wrFileRequest.GetResponse()
                     Dim NewUsersSize As Integer = response.ContentLength
+                    response.Close()
 
                     If NewUsersSize > UsersSize Then
                         theClient.DownloadFile("http://files.example/aw/bots/Users.zip", "Users.zip")
@@ -317,6 +318,14 @@ Partial Public Class Form1
             bol_AllowWhisper = True
         Else
             bol_AllowWhisper = False
+        End If
+    End Sub
+
+    Private Sub chkOptionsDisabled_CheckedChanged(sender As Object, e As EventArgs) Handles chkOptionsDisabled.CheckedChanged
+        If chkOptionsDisabled.Checked = True Then
+            bol_OptionsDisabled = True
+        Else
+            bol_OptionsDisabled = False
         End If
     End Sub
 

@@ -136,6 +136,7 @@ Partial Public Class Form1
 
                 Dim response As WebResponse = request.GetResponse
                 Dim Dat_Size As Integer = CInt(response.ContentLength)
+                response.Close()
 
                 If Dat_Size > UsersDBOldSize Then
 
@@ -192,6 +193,7 @@ Partial Public Class Form1
 
                 Dim response1 As WebResponse = request1.GetResponse
                 Dim Dat_Size As Integer = CInt(response1.ContentLength)
+                response1.Close()
 
                 If Not Dat_Size = DatOldSize Then
 

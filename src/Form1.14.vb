@@ -85,14 +85,12 @@ Partial Public Class Form1
     Private Sub btnShowNamesAdmins_Click(sender As System.Object, e As System.EventArgs) Handles btnShowNamesAdmins.Click
         Try
             Dim listnames As String
-            ' VB converts the NewLine string to its first character, so this splits on vbCr only.
-            ' For example, "12" & vbCrLf & "34" gives "12" and vbLf & "34", which is why the loop
-            ' strips vbLf.
-            Dim aLines() As String = txtAdmins.Text.Split(Environment.NewLine)
+            ' A line ends at vbCrLf or at vbLf alike, as ReadAllLines reads the file. For example,
+            ' "12" & vbCrLf & "34" & vbLf gives "12", "34" and "".
+            Dim aLines() As String = txtAdmins.Text.Split({vbCrLf, vbLf}, StringSplitOptions.None)
             For Each line As String In aLines
-                ' A piece that is only vbLf comes from a blank line and is skipped.
-                If Not line = vbLf Then
-                    line = line.Replace(vbLf, "")
+                ' An empty piece comes from a blank or last line and is skipped.
+                If Not line = Nothing Then
                     For Each citizen As Object In UsersArr
                         ' Only the first entry with a matching number is used, because of Exit
                         ' For.
@@ -119,10 +117,9 @@ Partial Public Class Form1
     Private Sub btnShowNamesEject_Click(sender As System.Object, e As System.EventArgs) Handles btnShowNamesEject.Click
         Try
             Dim listnames As String
-            Dim aLines() As String = txtEject.Text.Split(Environment.NewLine)
+            Dim aLines() As String = txtEject.Text.Split({vbCrLf, vbLf}, StringSplitOptions.None)
             For Each line As String In aLines
-                If Not line = vbLf Then
-                    line = line.Replace(vbLf, "")
+                If Not line = Nothing Then
                     For Each citizen As Object In UsersArr
                         If citizen(0) = line Then
                             If Not citizen(1) = Nothing Then
@@ -144,10 +141,9 @@ Partial Public Class Form1
     Private Sub btnShowNamesBuild_Click(sender As System.Object, e As System.EventArgs) Handles btnShowNamesBuild.Click
         Try
             Dim listnames As String
-            Dim aLines() As String = txtBuildRights.Text.Split(Environment.NewLine)
+            Dim aLines() As String = txtBuildRights.Text.Split({vbCrLf, vbLf}, StringSplitOptions.None)
             For Each line As String In aLines
-                If Not line = vbLf Then
-                    line = line.Replace(vbLf, "")
+                If Not line = Nothing Then
                     Dim isthere As Boolean = False
                     For Each citizen As Object In UsersArr
                         If citizen(0) = line Then

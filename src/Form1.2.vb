@@ -447,6 +447,7 @@ Partial Public Class Form1
                     Dim readText As String = File.ReadAllText(Application.StartupPath & "\BuildRights.txt")
                     txtBuildRights.Text = readText
                 End If
+                ArrBuildRights()
                 GroupBox6.Enabled = True
 
             Else
@@ -457,8 +458,10 @@ Partial Public Class Form1
             txtLog.SelectedText = Now & " - Bot is up and running!" & vbCrLf
             txtLog.SelectionStart = 0
             txtLog.ScrollToCaret()
+            ' The owner is the citizen the bot logs in with. bot_owner is read from the
+            ' attributes filled by the citizen lookup on user.
+            user = Trim(txtCitNum.Text)
             greeterAW.CitizenAttributesByNumber(user)
-            ' bot_owner is read from the attributes filled by the citizen lookup on user.
             bot_owner = greeterAW.Attributes.CitizenName
 
         Catch ex As Exception

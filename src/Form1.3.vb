@@ -112,10 +112,10 @@ Partial Public Class Form1
 
             Dim strCity As String = Nothing
             Dim strState As String = Nothing
-            ' GeoString must hold at least one "|". If it is Nothing or has no separator, the
-            ' split or strArr(1) throws, and the Catch below ends the handler before the log line
-            ' and the notices.
-            If bol_GeoIP = True Then
+            ' Without an address GeoString stays Nothing and the notices go out without a place.
+            ' Otherwise it must hold at least one "|"; with no separator strArr(1) throws, and the
+            ' Catch below ends the handler before the log line and the notices.
+            If bol_GeoIP = True And GeoString <> Nothing Then
                 Dim strArr() As String
                 strArr = GeoString.Split("|")
                 strCity = strArr(0)
