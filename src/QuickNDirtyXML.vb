@@ -7,8 +7,7 @@ Namespace QuickNDirtyXML
 
     Public Class Settings
 
-        ' Each call reads the file anew and each write saves at once, so several Settings objects
-        ' may be alive at once.
+        ' Each call reads the file anew and each write saves at once.
         Private ReadOnly m_FileName As String = System.IO.Path.Combine(Application.StartupPath, "Settings.xml")
 
         ''' <summary>

@@ -1,7 +1,7 @@
 #!/bin/bash
 # Starts the stand-in universe (stubs/Universe: the Active Worlds universe/world server on port 6670
 # and the web services on port 80) in the background under mono, after pointing the service host
-# names at this machine. Usage: stubs/start.sh [start|stop|status]
+# names at this machine. Usage: stubs/start.sh [start|stop]
 # Log: $UNIVERSE_LOG (default /tmp/universe.log); pid file: $UNIVERSE_PID (default /tmp/universe.pid).
 here=$(cd "$(dirname "$0")" && pwd)
 exe=$here/Universe/bin/Debug/net48/Universe.exe
@@ -16,11 +16,8 @@ case "${1:-start}" in
 stop)
     if running; then kill "$(cat "$pidfile")"; echo "universe stopped"; else echo "universe not running"; fi
     rm -f "$pidfile"; exit 0 ;;
-status)
-    if running; then echo "universe running (pid $(cat "$pidfile"))"; else echo "universe not running"; exit 1; fi
-    exit 0 ;;
 start) ;;
-*) echo "usage: $0 [start|stop|status]" >&2; exit 2 ;;
+*) echo "usage: $0 [start|stop]" >&2; exit 2 ;;
 esac
 
 for h in $hosts; do

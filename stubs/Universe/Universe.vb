@@ -1,6 +1,6 @@
 ' Stands in for the Active Worlds universe and world server (TCP 6670: bots through stubs/AW, people
-' through nc) and for the web services the bot calls on port 80 (the ipstack geo lookup, Users.zip,
-' the bot update folder and the GeoLite file). Everything it answers comes from world.txt beside it.
+' through nc) and for the web services the bot calls on port 80 (the ipstack geo lookup, Users.zip
+' and the bot update folder). Everything it answers comes from world.txt beside it.
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Net
@@ -455,7 +455,7 @@ Module Universe
         Return complete
     End Function
 
-    ' ---- HTTP: the geo lookup, Users.zip, the update folder and the GeoLite file ----
+    ' ---- HTTP: the geo lookup, Users.zip and the update folder ----
 
     Sub ServeHttp()
         Dim http As New HttpListener
@@ -487,8 +487,6 @@ Module Universe
         ElseIf p.Contains("/botupdates/") Then
             body = UpdateFile(p.Substring(p.IndexOf("/botupdates/") + 12))
             type = "text/plain"
-        ElseIf p.EndsWith(".gz") Then
-            body = GeoGz()
         ElseIf p.Trim("/"c).Split("."c).Length = 4 AndAlso IPAddress.TryParse(p.Trim("/"c), ip) Then
             body = Text.Encoding.UTF8.GetBytes(GeoJson(p.Trim("/"c)))
             type = "application/json"
@@ -538,19 +536,6 @@ Module Universe
         Dim full = Path.Combine(dir, name)
         If name.Contains("/") OrElse name.Contains("\") OrElse Not File.Exists(full) Then Return Nothing
         Return File.ReadAllBytes(full)
-    End Function
-
-    Function GeoTable() As String
-        Return String.Join(vbLf, Geo.Select(Function(g) String.Join("|", g))) & vbLf
-    End Function
-
-    Function GeoGz() As Byte()
-        Dim ms As New MemoryStream
-        Using gz As New GZipStream(ms, CompressionMode.Compress, True)
-            Dim data = Text.Encoding.UTF8.GetBytes(GeoTable())
-            gz.Write(data, 0, data.Length)
-        End Using
-        Return ms.ToArray()
     End Function
 
     Function InRange(ip As String, cidr As String) As Boolean
