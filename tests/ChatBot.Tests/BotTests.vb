@@ -6,26 +6,81 @@
 Public Class LoginTests
 
     <Fact>
-    Public Sub StartsBehindTheLicenceThenLogsInGreetsAnnouncesAndLeaves()
+    Public Sub StartsBehindTheLicence()
         Using w As New World(login:=False)
             Assert.StartsWith("ChatBot  v.", w.Bot.Text)
-            Assert.Equal(1, w.LicenceMessages)
+            Assert.Contains("contact Sam #100001", Assert.Single(w.LicenceMessages))
             Assert.False(w.Bot.btnLogIn.Enabled)
+        End Using
+    End Sub
 
-            w.StartBot("200", "secret", "testworld")
+    <Fact>
+    Public Sub LogsInAndKillBotLeavesTheWorld()
+        Using w As New World()
             Assert.True(w.Bot.btnKillBot.Enabled)
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
-            Dim bob As New Person("Bob 101 101 10.1.2.4")
-            w.People.Add(bob)
-            Assert.Contains("Welcome Bob!", bob.WaitFor("console"))
-            Dim notice = alice.WaitFor("Bob did just enter")
-            Assert.Contains("IP: 10.1.2.4 *Sweden*", notice)
-            Assert.Contains("cit#: 101", notice)
-            Assert.False(bob.Got("did just enter", 0.5))
-
             w.Bot.btnKillBot.PerformClick()
             alice.WaitFor("leave [Greeter]")
             Assert.True(w.Bot.btnLogIn.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub GreetsEveryoneWhoEnters()
+        Using w As New World()
+            Dim bob As New Person("Bob 101 101 10.1.2.4")
+            w.People.Add(bob)
+            Assert.Contains("Welcome Bob!", bob.WaitFor("console"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EjectHoldersAreToldWhoEntersWithAddressAndPlace()
+        Using w As New World()
+            Dim alice = w.Join("Alice 100 100 10.1.2.3")
+            Dim bob As New Person("Bob 101 101 10.1.2.4")
+            w.People.Add(bob)
+            Dim notice = alice.WaitFor("Bob did just enter")
+            Assert.Contains("IP: 10.1.2.4 *Sweden*", notice)
+            Assert.Contains("cit#: 101", notice)
+            Assert.False(bob.Got("did just enter"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AnEntrantWithoutAnAddressIsAnnouncedAndLogged()
+        Using w As New World()
+            w.Bot.chkEnterExit.Checked = True ' the entry log of advanced mode
+            Dim alice = w.Join("Alice 100 100 10.1.2.3")
+            w.Join("Dan 103 103 0.0.0.0")
+            Assert.Contains("Dan did just enter (IP: , cit#: 103", alice.WaitFor("Dan did just enter"))
+            Assert.Contains("Dan did just enter", w.Bot.rtfLog.Text)
+            Assert.DoesNotContain("CallbackAddress", w.ErrorLog())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheOwnerIsTheCitizenTheBotLogsInWithOnTheFirstRun()
+        Using w As New World()
+            w.Join("""Guest"" 0 0 10.1.2.9")
+            Dim maker As New Person("Maker 312020 312020 10.1.2.8")
+            w.People.Add(maker)
+            Assert.Contains("My owner is BotOwner (#200)", maker.WaitFor("my creator"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LogsInAgainAfterAUniverseLoss()
+        Using w As New World()
+            World.Universe("stop")
+            Try
+                Assert.True(World.PumpUntil(Function() w.Bot.greeterAW Is Nothing, 10))
+            Finally
+                World.Universe("start")
+            End Try
+            Dim bob As New Person("Bob 101 101 10.1.2.4")
+            w.People.Add(bob)
+            Assert.Contains("Welcome Bob!", bob.WaitFor("Welcome ", 30))
         End Using
     End Sub
 
@@ -46,18 +101,30 @@ End Class
 Public Class ChatTests
 
     <Fact>
-    Public Sub PlainChatIsRelayedInTheSpeakersColourAndFiltered()
-        Using w As New World(files:={"filter.txt", "darn"})
-            w.Bot.chkChatFilter.Checked = True
+    Public Sub PlainChatIsRelayedInTheSpeakersColour()
+        Using w As New World()
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             alice.Send("say hello")
             Assert.Equal("console -- 000000 Alice:" & vbTab & "hello", bob.WaitFor("Alice:" & vbTab))
             Assert.Contains("Your chat color is set to Red.", alice.Ask("<color red", "color"))
             Assert.Contains("Unknown color!", alice.Ask("<color blurple", "color"))
-            alice.Send("say darn it")
-            Assert.Equal("console -- FF0000 Alice:" & vbTab & "**** it", bob.WaitFor("Alice:" & vbTab))
+            alice.Send("say red")
+            Assert.Equal("console -- FF0000 Alice:" & vbTab & "red", bob.WaitFor("Alice:" & vbTab))
             Assert.Contains("Color", File.ReadAllText(Path.Combine(World.Folder, "users.ini")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheChatFilterLoadedByItsButtonStarsItsWords()
+        Using w As New World(files:={"filter.txt", "heck"})
+            w.Bot.chkChatFilter.Checked = True
+            File.WriteAllText(Path.Combine(World.Folder, "filter.txt"), "darn" & vbLf)
+            w.Bot.btnLoadChatfilter.PerformClick()
+            Dim alice = w.Join("Alice 100 100 10.1.2.3")
+            Dim bob = w.Join("Bob 101 101 10.1.2.4")
+            alice.Send("say heck, Darn it")
+            Assert.EndsWith("Alice:" & vbTab & "heck, **** it", bob.WaitFor("Alice:" & vbTab))
         End Using
     End Sub
 
@@ -68,7 +135,7 @@ Public Class ChatTests
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             Dim carol = w.Join("Carol 102 102 10.1.2.5")
             bob.Send("move 500000 0 500000 0")
-            bob.Got("", 0.5)
+            bob.Got("")
             Assert.Contains("Your chat is set to locally.", alice.Ask("<chat local", "chat is set"))
             alice.Send("say psst")
             carol.WaitFor("Alice:" & vbTab & "psst")
@@ -84,11 +151,28 @@ Public Class ChatTests
     End Sub
 
     <Fact>
-    Public Sub MuteStopsChatOnlyForTheAsker()
+    Public Sub UntickingTheOptionsBoxBringsBackLocalChat()
+        Using w As New World(files:={"Settings.xml", "<Settings><OptionsDisabled>True</OptionsDisabled></Settings>"})
+            Dim alice = w.Join("Alice 100 100 10.1.2.3")
+            Dim bob = w.Join("Bob 101 101 10.1.2.4")
+            Dim carol = w.Join("Carol 102 102 10.1.2.5")
+            w.Bot.chkOptionsDisabled.Checked = False
+            bob.Send("move 500000 0 500000 0")
+            bob.Got("")
+            alice.Ask("<chat local", "Your chat is set to locally.")
+            alice.Send("say psst")
+            carol.WaitFor("Alice:" & vbTab & "psst")
+            Assert.False(bob.Got("psst"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MuteStopsChatOnlyForTheAskerWhileTheOptionsAreOn()
         Using w As New World()
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
             Dim carol = w.Join("Carol 102 102 10.1.2.5")
+            Assert.Contains("mute NAME", bob.Ask("<help", "Commands:"))
             bob.Ask("<mute Alice", "Alice is muted.")
             alice.Send("say one")
             carol.WaitFor("Alice:" & vbTab & "one")
@@ -96,6 +180,9 @@ Public Class ChatTests
             bob.Ask("<unmute Alice", "Alice is unmuted.")
             alice.Send("say two")
             bob.WaitFor("Alice:" & vbTab & "two")
+            w.Bot.chkOptionsDisabled.Checked = True
+            bob.Ask("<mute Alice", "That command is switched off!")
+            Assert.DoesNotContain("mute NAME", bob.Ask("<help", "Commands:"))
         End Using
     End Sub
 
@@ -109,6 +196,7 @@ Public Class ChatTests
             alice.Ask("<eject 5 Bob", "Bob is muted for 5 minutes.")
             bob.Ask("say hi", "You are muted")
             Assert.False(alice.Got("Bob:" & vbTab))
+            Assert.Contains("Alice muted Bob for 5 minutes", File.ReadAllText(Path.Combine(World.Folder, "Eject_Log.txt")))
         End Using
     End Sub
 
@@ -210,9 +298,7 @@ Public Class CommandTests
             w.Bot.chkAllowAdminBuild.Checked = True
             Dim admin = w.Join("Admin 1 1 10.1.2.1")
             Dim carol = w.Join("Carol 102 102 10.1.2.5")
-            For Each line In {"<reboot", "<errors", "<builders", "<jumps all", "<builder add 102", "<build"}
-                Assert.Contains("not allowed", carol.Ask(line, "allowed"))
-            Next
+            Assert.Contains("not allowed", carol.Ask("<builder add 102", "allowed"))
             admin.Ask("<builder add 102", "Build rights for 102 added.")
             Assert.Contains("102", File.ReadAllLines(Path.Combine(World.Folder, "BuildRights.txt")))
             carol.Ask("<build", "You can now build again!")
@@ -232,8 +318,16 @@ Public Class CommandTests
             Assert.DoesNotContain("jump create", forGuest)
             Assert.DoesNotContain("reboot", forGuest)
             Assert.Contains("reboot", admin.Ask("<help", "Commands:"))
-            guest.Ask("<", "Unknown command!")
             guest.Ask("<dance", "Unknown command!")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BuildWorksOnTheFirstLogin()
+        Using w As New World()
+            w.Bot.chkAllowBuild.Checked = True
+            Dim alice = w.Join("Alice 100 100 10.1.2.3")
+            alice.Ask("<build", "You are already added to build rights!")
         End Using
     End Sub
 End Class

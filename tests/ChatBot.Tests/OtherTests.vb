@@ -22,19 +22,18 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub SettingsComeBackAsTheTypesStored()
-        Dim settings As New Settings
-        Dim day As Date = #5/6/2030 7:08:09 AM#
-        settings.PutSetting("Settings/UsersDBTime", day)
-        settings.PutSetting("Settings/BotColor", -8388353)
-        settings.PutSetting("Settings/Tab", True)
-        Dim back As Date = settings.GetSetting("Settings/UsersDBTime", "2000-01-01")
-        Dim color As Integer = settings.GetSetting("Settings/BotColor", 0)
-        Dim tab As Boolean = settings.GetSetting("Settings/Tab", False)
-        Assert.Equal(day, back)
-        Assert.Equal(-8388353, color)
-        Assert.True(tab)
-        Assert.Equal("none", settings.GetSetting("Settings/Missing", "none"))
+    Public Sub SettingsChangedOnTheFormComeBackAfterARestart()
+        Using w As New World(login:=False)
+            w.Bot.txtBotName.Text = "Keeper"
+            w.Bot.chkJumpPoints.Checked = False
+            w.Bot.txtMaxJumps.Text = "3"
+            w.Bot.Close()
+        End Using
+        Using w As New World(login:=False, keepSettings:=True)
+            Assert.Equal("Keeper", w.Bot.txtBotName.Text)
+            Assert.False(w.Bot.chkJumpPoints.Checked)
+            Assert.Equal("3", w.Bot.txtMaxJumps.Text)
+        End Using
     End Sub
 End Class
 
@@ -90,14 +89,68 @@ Public Class SignTests
     End Sub
 End Class
 
+Public Class RightsTests
+
+    <Fact>
+    Public Sub NamesButtonsListTheCitizensOfEachList()
+        Using w As New World(login:=False, files:={"Users.txt", "1 Admin" & vbLf & "100 Alice" & vbLf & "101 Bob" & vbLf,
+                                                    "Admins.txt", "1" & vbCrLf & "100" & vbCrLf, "EjectRights.txt", "1" & vbCrLf & "100" & vbCrLf,
+                                                    "BuildRights.txt", "1" & vbCrLf & "100" & vbCrLf})
+            w.Bot.TabControl1.SelectedTab = w.Bot.TabPage2
+            For Each list As Control() In {New Control() {w.Bot.txtAdmins, w.Bot.btnShowNamesAdmins}, New Control() {w.Bot.txtEject, w.Bot.btnShowNamesEject}, New Control() {w.Bot.txtBuildRights, w.Bot.btnShowNamesBuild}}
+                Dim button As Button = list(1)
+                Assert.Equal("Number 1 is citizen  Admin" & vbCr & "Number 100 is citizen  Alice", Assert.Single(World.AnswerMessageBoxes(Sub() button.PerformClick())))
+                list(0).Text = "101" & vbLf & "1" & vbLf
+                Assert.Equal("Number 101 is citizen  Bob" & vbCr & "Number 1 is citizen  Admin", Assert.Single(World.AnswerMessageBoxes(Sub() button.PerformClick())))
+            Next
+        End Using
+    End Sub
+End Class
+
+Public Class LogTests
+
+    <Fact>
+    Public Sub TheErrorLogShowsInTheWindowNewestFirst()
+        Using w As New World(login:=False, files:={"Error_Log.txt", "1/1/2026 - AWLogin - older" & vbLf & "1/2/2026 - AWLogin - newer" & vbLf})
+            Dim log As String = w.Bot.txtLog.Text
+            Assert.InRange(log.IndexOf("newer"), 0, log.IndexOf("older"))
+        End Using
+    End Sub
+End Class
+
 Public Class UpdateTests
 
     <Fact>
-    Public Sub CheckForUpdatesFetchesTheCitizenListAndSaysWhenNothingIsNewer()
-        Using w As New World(login:=False)
-            w.Bot.chkUsersDB.Checked = True
-            Assert.Equal(1, World.AnswerMessageBoxes(Sub() w.Bot.Button3.PerformClick()))
+    Public Sub CheckForUpdatesFetchesTheCitizenListAndAnswersEveryClickAtOnce()
+        ' The scheduled download is not due, so the citizen list comes through the button.
+        Using w As New World(login:=False, files:={"Settings.xml", "<Settings><UsersDB>True</UsersDB><UsersDBTime>2099-01-01 00:00:00</UsersDBTime></Settings>"})
+            Dim clock = Diagnostics.Stopwatch.StartNew()
+            For i = 1 To 3
+                Assert.Contains("No updates available", Assert.Single(World.AnswerMessageBoxes(Sub() w.Bot.Button3.PerformClick())))
+            Next
+            Assert.InRange(clock.Elapsed.TotalSeconds, 0, 15)
             Assert.Contains("101 Bob", File.ReadAllText(Path.Combine(World.Folder, "Users.txt")))
+            Assert.True(w.Bot.Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheCitizenListIsDownloadedOnItsSchedule()
+        Dim users As String = Path.Combine(World.Folder, "Users.txt")
+        Using w As New World(login:=False, files:={"Settings.xml", "<Settings><UsersDB>True</UsersDB><UsersDBTime>2001-01-01 00:00:00</UsersDBTime></Settings>"})
+            Assert.True(World.PumpUntil(Function() File.Exists(users) AndAlso File.ReadAllText(users).Contains("101 Bob")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheScheduledUpdateCheckAsksTheUpdateFolderAndMovesOn()
+        Dim log As String = If(Environment.GetEnvironmentVariable("UNIVERSE_LOG"), "/tmp/universe.log")
+        Dim asked = Function() File.ReadAllLines(log).Count(Function(l) l.Contains("/botupdates/manifest.txt"))
+        Dim before As Integer = asked()
+        Using w As New World(login:=False, files:={"Settings.xml", "<Settings><AutoUpdateEnabled>True</AutoUpdateEnabled><AutoUpdate>2001-01-01 00:05:00</AutoUpdate></Settings>"})
+            Assert.True(World.PumpUntil(Function() asked() > before))
+            Dim nextCheck As Date = New Settings().GetSetting("Settings/AutoUpdate", "2001-01-01")
+            Assert.True(nextCheck > Now)
             Assert.True(w.Bot.Visible)
         End Using
     End Sub

@@ -59,8 +59,8 @@ Public Class Person
         Loop
     End Function
 
-    ''' <summary>Pumps the bot for a while and tells whether any received line contains text.</summary>
-    Public Function Got(text As String, Optional seconds As Double = 1.5) As Boolean
+    ''' <summary>Pumps the bot for a short while and tells whether any received line contains text.</summary>
+    Public Function Got(text As String, Optional seconds As Double = 0.5) As Boolean
         Dim until As Date = Now.AddSeconds(seconds)
         While Now < until
             Pump()
@@ -104,7 +104,7 @@ Public Class World
 
     Public ReadOnly Bot As Form1
     Public ReadOnly People As New List(Of Person)
-    Public ReadOnly LicenceMessages As Integer
+    Public ReadOnly LicenceMessages As List(Of String)
     Public Shared ReadOnly Folder As String = Application.StartupPath
 
     Public Sub New(Optional login As Boolean = True, Optional files As String() = Nothing, Optional keepSettings As Boolean = False)
@@ -123,14 +123,15 @@ Public Class World
         If login Then StartBot("200", "secret", "testworld")
     End Sub
 
-    ''' <summary>Runs action while a timer closes every message box it opens; returns their count.</summary>
-    Public Shared Function AnswerMessageBoxes(action As Action) As Integer
-        Dim count As Integer = 0
+    ''' <summary>Runs action while a timer closes every message box it opens; returns their texts.</summary>
+    Public Shared Function AnswerMessageBoxes(action As Action) As List(Of String)
+        Dim texts As New List(Of String)
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 200}
         AddHandler timer.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                                        If f.GetType().Name.Contains("MessageBox") Then
-                                           count += 1
+                                           ' Mono's message box keeps its text in this field.
+                                           texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                                            f.Close()
                                        End If
                                    Next
@@ -139,8 +140,13 @@ Public Class World
         action()
         timer.Stop()
         timer.Dispose()
-        Return count
+        Return texts
     End Function
+
+    ''' <summary>Stops or starts the stand-in universe with stubs/start.sh.</summary>
+    Public Shared Sub Universe(command As String)
+        Diagnostics.Process.Start("bash", Path.Combine(Folder, "../../../../../stubs/start.sh") & " " & command).WaitForExit()
+    End Sub
 
     Public Sub StartBot(citizen As String, password As String, world As String)
         Bot.txtCitNum.Text = citizen
