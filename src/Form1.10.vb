@@ -67,7 +67,7 @@ Partial Public Class Form1
                 bol_mute = INI.GetString("Mute", str_name_db_user, "0")
             Catch
                 bol_mute = False
-                INI.WriteString("Mute", str_name, Nothing)
+                INI.WriteString("Mute", str_name_db_user, Nothing)
             End Try
             bol_chat = INI.GetString("Chat", str_name_db_user, "0")
             str_muted_by = INI.GetString("Muted", str_name_db_user, "")
@@ -274,10 +274,11 @@ Partial Public Class Form1
                         End If
                     End If
                 Next
-                ' Names not starting with "[" come first, then "  / ", then the rest. Example:
-                ' "Ann, " and "[Bot], " join to "Ann,   / [Bot], ". Removing the last two
-                ' characters gives "Ann,   / [Bot]".
-                str_ibots = str_ibots & "  / " & str_cits
+                ' Names not starting with "[" come first, then "  / " when both kinds are there,
+                ' then the rest. Example: "Ann, " and "[Bot], " join to "Ann,   / [Bot], ".
+                ' Removing the last two characters gives "Ann,   / [Bot]".
+                If str_ibots <> Nothing And str_cits <> Nothing Then str_ibots = str_ibots & "  / "
+                str_ibots = str_ibots & str_cits
                 Dim str_users_ar As String = Nothing
                 If str_ibots <> Nothing Then
                     str_ibots = str_ibots.Remove(str_ibots.Length - 2)
@@ -302,6 +303,8 @@ Partial Public Class Form1
                         ' first message is 242 characters. The remaining 58 are sent after the
                         ' loop.
                         lastcomma = advisory_txt.LastIndexOf(", ", chars_to_client)
+                        ' Without a ", " the message is cut at the cap.
+                        If lastcomma = -1 Then lastcomma = chars_to_client - 2
                         If lastcomma > -1 Then
                             Dim str_adv_split As String = advisory_txt.Substring(0, lastcomma + 2)
                             advisory_txt = advisory_txt.Remove(0, lastcomma + 2)
@@ -343,6 +346,8 @@ Partial Public Class Form1
                     Dim advisory_txt As String = str_users_ar
                     While advisory_txt.Length > chars_to_client
                         lastcomma = advisory_txt.LastIndexOf(", ", chars_to_client)
+                        ' Without a ", " the message is cut at the cap.
+                        If lastcomma = -1 Then lastcomma = chars_to_client - 2
                         If lastcomma > -1 Then
                             Dim str_adv_split As String = advisory_txt.Substring(0, lastcomma + 2)
                             advisory_txt = advisory_txt.Remove(0, lastcomma + 2)
@@ -365,17 +370,17 @@ Partial Public Class Form1
                         ' for this arrival.
                         If Not user_arr(1) = str_name Then
                             user_arr(1) = str_name
-                            user_arr(2) = TimeVRT()
                             Dim d_login As Date = TimeVRT()
                             ' Swedish culture "G" formatting gives a fixed "yyyy-MM-dd HH:mm:ss"
                             ' pattern regardless of machine locale.
                             Dim str_login As String = d_login.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("sv-SE"))
+                            user_arr(2) = str_login
                             Dim TextWriter As New System.IO.StreamWriter(Application.StartupPath & "\Users.txt", False)
                             For Each user_a In UsersArr
-                                ' Entries with no stored time are written without a bracketed
-                                ' stamp.
+                                ' Each entry keeps its own stored time; entries with none are
+                                ' written without a bracketed stamp.
                                 If Not user_a(2) = Nothing Then
-                                    TextWriter.WriteLine(user_a(0) & " " & user_a(1) & " [" & str_login & "]")
+                                    TextWriter.WriteLine(user_a(0) & " " & user_a(1) & " [" & user_a(2) & "]")
                                 Else
                                     TextWriter.WriteLine(user_a(0) & " " & user_a(1))
                                 End If
@@ -397,7 +402,7 @@ Partial Public Class Form1
                     Dim str_login As String = d_login.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("sv-SE"))
                     TextWriter.WriteLine(int_Citizen & " " & str_name & " [" & str_login & "]")
                     TextWriter.Close()
-                    UsersArr.Add(New String() {int_Citizen, str_name, TimeVRT()})
+                    UsersArr.Add(New String() {int_Citizen, str_name, str_login})
                 End If
             End If
 

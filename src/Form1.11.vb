@@ -151,7 +151,8 @@ Partial Public Class Form1
         End Try
 
         Try
-            For Each user As Object In kicked_user
+            ' A copy is walked, so removing an expired entry does not end the loop.
+            For Each user As Object In kicked_user.ToArray
                 If user(1) < Now Then
                     kicked_user.Remove(user)
                 End If
@@ -194,12 +195,6 @@ Partial Public Class Form1
                         If File.Exists(Application.StartupPath & "\Users.txt") Then
                             File.Move(Application.StartupPath & "\Users.txt", "Users.txt-old")
                         End If
-                        If File.Exists(Application.StartupPath & "\Users.txt-old") Then
-                            File.Delete(Application.StartupPath & "\Users.txt-old")
-                        End If
-
-
-                        s.PutSetting("Settings/UsersDBSize", NewUsersSize)
 
                         Using zip As ZipFile = ZipFile.Read(Application.StartupPath + "\Users.zip")
                             Dim zippedFile As ZipEntry
@@ -210,6 +205,12 @@ Partial Public Class Form1
                                 End If
                             Next
                         End Using
+
+                        ' As in AutoUpdatingManual, the backup and the new size go after the extraction.
+                        If File.Exists(Application.StartupPath & "\Users.txt-old") Then
+                            File.Delete(Application.StartupPath & "\Users.txt-old")
+                        End If
+                        s.PutSetting("Settings/UsersDBSize", NewUsersSize)
                         If File.Exists(Application.StartupPath & "\Users.zip") Then
                             File.Delete(Application.StartupPath & "\Users.zip")
                         End If
@@ -242,73 +243,74 @@ Partial Public Class Form1
     End Function
 
     Private Sub chkSavePass_MouseHover(sender As Object, e As EventArgs) Handles chkSavePass.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        ' Static: each hover handler makes its tooltip once and reuses it on later hovers.
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Save Password"}
         RPM.SetToolTip(chkSavePass, "If this is unchecked you need to add the password everytime you start the bot." & vbNewLine & "If it's saved it will encrypt the password before it's saved.")
     End Sub
 
     Private Sub Label4_MouseHover(sender As Object, e As EventArgs) Handles Label4.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Prefix"}
         RPM.SetToolTip(Label4, "This is used so the bot knows that the ""chat"" is a command." & vbNewLine & "It can contain up to 3 characters.")
     End Sub
 
     Private Sub btnBotColor_MouseHover(sender As Object, e As EventArgs) Handles btnBotColor.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on enter/exit messages"}
         RPM.SetToolTip(btnBotColor, "Click the button to change the color of those messages from the bot")
     End Sub
 
     Private Sub Label7_MouseHover(sender As Object, e As EventArgs) Handles Label7.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on enter/exit messages"}
         RPM.SetToolTip(Label7, "Click the button to change the color of those messages from the bot")
     End Sub
 
     Private Sub Label8_MouseHover(sender As Object, e As EventArgs) Handles Label8.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on other messages"}
         RPM.SetToolTip(Label8, "Click the button to change the color of all messages (except enter/exit) from the bot")
     End Sub
 
     Private Sub btnBotColorInfo_MouseHover(sender As Object, e As EventArgs) Handles btnBotColorInfo.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on other messages"}
         RPM.SetToolTip(btnBotColorInfo, "Click the button to change the color of all messages (except enter/exit) from the bot")
     End Sub
 
     Private Sub Label6_MouseHover(sender As Object, e As EventArgs) Handles Label6.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Default Color"}
         RPM.SetToolTip(Label6, "Click the button to change the default chat color of the chat." & vbNewLine & "If a user has not chosen a color, this is the color they will have.")
     End Sub
 
     Private Sub chkMute_MouseHover(sender As Object, e As EventArgs) Handles chkMute.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Mute"}
         RPM.SetToolTip(chkMute, "Allows users to mute other users." & vbNewLine & vbNewLine & "Please note that this sends all messages individually" & vbNewLine & "instead of one message to all if it's disabled." & vbNewLine & "This means the workload for the bot and the server increases.")
     End Sub
 
     Private Sub chkAllowEject_MouseHover(sender As Object, e As EventArgs) Handles chkAllowEject.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Eject"}
         RPM.SetToolTip(chkAllowEject, "Allows users with Eject rights to eject through the bot." & vbNewLine & vbNewLine & "To eject you say: [Prefix]Eject [How long the eject will last in minutes] [And the name of the user]")
     End Sub
 
     Private Sub chkAnnounceEjectRights_MouseHover(sender As Object, e As EventArgs) Handles chkAnnounceEjectRights.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Announce"}
         RPM.SetToolTip(chkAnnounceEjectRights, "If enabled it sends a message to everyone with Eject rights" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message include IP#, Cit#, Privs# (with name), Session#," & vbNewLine & "Location and the time in VRT." & vbNewLine & vbNewLine & "Any user with Eject rights can choose to turn these messages off and on.")
     End Sub
 
     Private Sub chkAnnouncePSRights_MouseHover(sender As Object, e As EventArgs) Handles chkAnnouncePSRights.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Announce"}
         RPM.SetToolTip(chkAnnouncePSRights, "If enabled it sends a message to everyone with Public Speaker rights" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message include Cit#, Privs# (with name), Session#," & vbNewLine & "Location and the time in VRT. (Note that the IP# is not shown for those with PS rights)" & vbNewLine & vbNewLine & "Any user with PS rights can choose to turn these messages off and on.")
     End Sub
 
     Private Sub chkAnnounceAll_MouseHover(sender As Object, e As EventArgs) Handles chkAnnounceAll.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Announce"}
         RPM.SetToolTip(chkAnnounceAll, "If enabled it sends a message to everyone in the world" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message only shows the Time unless a user has Eject or Public Speaker rights.")
     End Sub
@@ -330,7 +332,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub CheckBox1_MouseHover(sender As Object, e As EventArgs) Handles CheckBox1.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Global Mute"}
         RPM.SetToolTip(CheckBox1, "Allows users with Eject rights to mute a user through the bot." & vbNewLine & vbNewLine & "To mute you say: [Prefix] [How long the mute will last in minutes] [And the name of the user]")
     End Sub
@@ -365,14 +367,16 @@ Partial Public Class Form1
 
             Do
                 Line = reader.ReadLine
-                If Not Line Is Nothing Then
+                ' A blank line is skipped: as an empty alternative it would match first everywhere.
+                If Line <> Nothing Then
                     Chat_Filter = Chat_Filter & Line & "|"
                 End If
             Loop Until Line Is Nothing
             reader.Close()
 
+            ' A file without words leaves no pattern, so nothing is filtered.
             Chat_Filter = Chat_Filter.Remove((Chat_Filter.Length - 1))
-            Chat_Filter = Chat_Filter & ")"
+            If Chat_Filter <> Nothing Then Chat_Filter = Chat_Filter & ")"
         Catch ex As Exception
             WriteLog("Error_Log.txt", "LoadChatFilter - " & ex.Message)
         End Try
@@ -426,13 +430,13 @@ Partial Public Class Form1
     End Sub
 
     Private Sub btnEditChatFilter_MouseHover(sender As Object, e As EventArgs) Handles btnEditChatFilter.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 100000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 100000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Chat Filter"}
         RPM.SetToolTip(btnEditChatFilter, "Add all new words on seperate lines!" & vbNewLine & vbNewLine & "To allow a word within words add ""\b"" before and after the word." & vbNewLine & "For example: ""\bass\b"" will allow words like ""assassin"" but not the word ""ass"". ")
     End Sub
 
     Private Sub btnLoadChatfilter_MouseHover(sender As Object, e As EventArgs) Handles btnLoadChatfilter.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Reload Chat Filter"}
         RPM.SetToolTip(btnLoadChatfilter, "Click this after you have edited the Chat Filter file." & vbNewLine & "This will load the changed words into the bot")
     End Sub
@@ -446,7 +450,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Label9_MouseHover(sender As Object, e As EventArgs) Handles Label9.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Admins"}
         RPM.SetToolTip(Label9, "Added citizens here will allow them to do some special commands to the bot. " & vbNewLine & "Like restart the bot for example." & vbNewLine & "(Please note...This is working through citizen numbers...not through privs)" & vbNewLine & vbNewLine & "(Add each citizen # on a new line!)")
     End Sub
@@ -496,7 +500,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button3_MouseHover(sender As Object, e As EventArgs) Handles Button3.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Reload Admins"}
         RPM.SetToolTip(btnAdmins, "Whenever cit# is added or removed from the list" & vbNewLine & "then click on this button so the bot gets the changes.")
     End Sub
@@ -531,6 +535,7 @@ Partial Public Class Form1
                 sw.Close()
             End If
         Catch ex As Exception
+            WriteLog("Error_Log.txt", "ArrBotAdmins - " & ex.Message)
         End Try
     End Sub
 
@@ -564,6 +569,7 @@ Partial Public Class Form1
                 sw.Close()
             End If
         Catch ex As Exception
+            WriteLog("Error_Log.txt", "ArrBotEjects - " & ex.Message)
         End Try
     End Sub
 
@@ -582,7 +588,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Label10_MouseHover(sender As Object, e As EventArgs) Handles Label10.MouseHover
-        Dim RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
         .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Max Points"}
         RPM.SetToolTip(Label10, "This will limit how many jump points a user can have." & vbNewLine & "(Note that the bot host can add as many as he/she wants by editing the JumpPoints.ini file)")
     End Sub

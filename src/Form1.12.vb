@@ -29,7 +29,7 @@ Partial Public Class Form1
 #Region "Checkboxes: Restore chat / Startup"
     'Restore chat
     Private Sub chkRestoreChat_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkRestoreChat.MouseHover
-        Dim ToolTip1 As New ToolTip()
+        Static ToolTip1 As New ToolTip()
 
         ' Set up the delays for the ToolTip.
         ToolTip1.AutoPopDelay = 10000
@@ -61,7 +61,7 @@ Partial Public Class Form1
         txtLog.DeselectAll()
     End Sub
     Private Sub chkLoadStartup_MouseHover(sender As System.Object, e As System.EventArgs) Handles chkLoadStartup.MouseHover
-        Dim ToolTip1 As New ToolTip()
+        Static ToolTip1 As New ToolTip()
 
         ' Set up the delays for the ToolTip.
         ToolTip1.AutoPopDelay = 10000
@@ -149,17 +149,21 @@ Partial Public Class Form1
                     If IO.File.Exists(Application.StartupPath & "\Users.txt") Then
                         IO.File.Move(Application.StartupPath & "\Users.txt", "Users.txt-old")
                     End If
-                    If IO.File.Exists(Application.StartupPath & "\Users.txt-old") Then
-                        IO.File.Delete(Application.StartupPath & "\Users.txt-old")
-                    End If
-
-                    MySettings.PutSetting("Settings/UsersDBSize", Dat_Size)
 
                     Using zip As ZipFile = ZipFile.Read(Application.StartupPath & "\Users.zip")
                         For Each e As ZipEntry In zip
-                            e.Extract()
+                            If IsInsideFolder(Directory.GetCurrentDirectory(), e.FileName) Then
+                                e.Extract()
+                            End If
                         Next
                     End Using
+
+                    ' The backup and the new size go only after the list is extracted, so a failed
+                    ' extraction keeps the old list and is downloaded again next time.
+                    If IO.File.Exists(Application.StartupPath & "\Users.txt-old") Then
+                        IO.File.Delete(Application.StartupPath & "\Users.txt-old")
+                    End If
+                    MySettings.PutSetting("Settings/UsersDBSize", Dat_Size)
 
                     If IO.File.Exists(Application.StartupPath & "\Users.zip") Then
                         IO.File.Delete(Application.StartupPath & "\Users.zip")
@@ -288,7 +292,7 @@ Partial Public Class Form1
 
     Private Sub txtUpdateDays_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtUpdateDays.KeyPress
 
-        Dim chNumbers As String = "0123456789""c"
+        Dim chNumbers As String = "0123456789" & ControlChars.Back
         ' Checks whether the pressed key is a letter or symbol
         If e.KeyChar <> ControlChars.Cr AndAlso chNumbers.IndexOf(e.KeyChar) = -1 Then
             ' Cancels the event (disables input of the key)
@@ -298,7 +302,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub txtUpdateHour_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtUpdateHour.KeyPress
-        Dim chNumbers As String = "0123456789""c"
+        Dim chNumbers As String = "0123456789" & ControlChars.Back
         ' Checks whether the pressed key is a letter or symbol
         If e.KeyChar <> ControlChars.Cr AndAlso chNumbers.IndexOf(e.KeyChar) = -1 Then
             ' Cancels the event (disables input of the key)
@@ -307,7 +311,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub txtUpdateMinute_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles txtUpdateMinute.KeyPress
-        Dim chNumbers As String = "0123456789""c"
+        Dim chNumbers As String = "0123456789" & ControlChars.Back
         ' Checks whether the pressed key is a letter or symbol
         If e.KeyChar <> ControlChars.Cr AndAlso chNumbers.IndexOf(e.KeyChar) = -1 Then
             ' Cancels the event (disables input of the key)
@@ -367,8 +371,9 @@ Partial Public Class Form1
             Dim File_Matches As Boolean = False
 
             'get users rights
+            ' The empty pieces of an empty string or of repeated and trailing spaces are skipped.
             For Each Line As String In FullAttributes
-                builds.Add(Line)
+                If Line <> Nothing Then builds.Add(Line)
             Next
 
             'check if the user already has build rights
@@ -447,7 +452,7 @@ Partial Public Class Form1
 
                 greeterAW.Attributes.ConsoleMessage = "You can now build again!"
                 greeterAW.ConsoleMessage(session)
-            Else
+            ElseIf File_Matches = True Then
                 greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                 greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                 greeterAW.Attributes.ConsoleColor = Color.FromArgb(CInt(BotColorInfo))
@@ -506,14 +511,18 @@ Partial Public Class Form1
 
     Private Sub tmrFlipPictures_Tick(sender As Object, e As EventArgs) Handles tmrFlipPictures.Tick
         'Picture flip folder updates
-        If bol_BotRunning = True Then
-            If chkPics.Checked Then
-                If pic_folder_updates <= Now Then
-                    pic_folder_updates = Now.AddMinutes(txtPicsUpdate.Text)
-                    UpdateFolder()
+        Try
+            If bol_BotRunning = True Then
+                If chkPics.Checked Then
+                    If pic_folder_updates <= Now Then
+                        pic_folder_updates = Now.AddMinutes(txtPicsUpdate.Text)
+                        UpdateFolder()
+                    End If
                 End If
             End If
-        End If
+        Catch ex As Exception
+
+        End Try
 
         'Flip pictures
         Try
@@ -590,6 +599,7 @@ Partial Public Class Form1
 
         Catch ex As Exception
             MsgBox("Could not access the website")
+            Exit Sub
         End Try
 
         'write information in buffer to a file

@@ -422,7 +422,8 @@ Partial Public Class Form1
         frmQuery.Show()
     End Sub
     Private Sub btnQuery_MouseHover(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnQuery.MouseHover
-        Dim toolTip As New ToolTip
+        ' Made on the first hover and reused on later ones (Static).
+        Static toolTip As New ToolTip
 
         ' An AutoPopDelay of 10000 ms keeps the balloon up for 10 seconds, and it appears after
         ' half a second.
@@ -438,9 +439,9 @@ Partial Public Class Form1
     End Sub
 #Region "Text Boxes Validation"
     Private Sub txtPicsUpdate_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPicsUpdate.KeyPress
-        ' Only digits, the double quote and a lowercase "c" may be typed. Enter is let through,
-        ' and every other character is swallowed.
-        Dim string1 As String = "0123456789" & Chr(34) & "c" 'add the character that you want to allow for your textbox
+        ' Only digits and Backspace may be typed. Enter is let through, and every other character
+        ' is swallowed.
+        Dim string1 As String = "0123456789" & ControlChars.Back 'add the character that you want to allow for your textbox
         If e.KeyChar <> Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             If string1.IndexOf(e.KeyChar) = -1 Then
                 e.Handled = True
@@ -448,7 +449,7 @@ Partial Public Class Form1
         End If
     End Sub
     Private Sub txtPicChange_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtPicChange.KeyPress
-        Dim string1 As String = "0123456789" & Chr(34) & "c" 'add the character that you want to allow for your textbox
+        Dim string1 As String = "0123456789" & ControlChars.Back 'add the character that you want to allow for your textbox
         If e.KeyChar <> Microsoft.VisualBasic.ChrW(Keys.Enter) Then
             If string1.IndexOf(e.KeyChar) = -1 Then
                 e.Handled = True
@@ -556,10 +557,11 @@ Partial Public Class Form1
                     signtext = currsong
                     signtitle = currsong
                 Else
-                    ' With a leading number, the number is dropped, the second part goes before
-                    ' the colon and the third becomes the quoted title. "12 - Artist - Song" gives
-                    ' "Artist:" on one line and "Song" in quotes on the next.
-                    If IsNumeric(Trim(sSong(0))) = True Then
+                    ' With a leading number and at least three parts, the number is dropped, the
+                    ' second part goes before the colon and the third becomes the quoted title.
+                    ' "12 - Artist - Song" gives "Artist:" on one line and "Song" in quotes on the
+                    ' next; "12 - Song" is shown as "12:" and "Song".
+                    If IsNumeric(Trim(sSong(0))) = True And sSong.Length > 2 Then
                         Dim fNumb As String = Trim(sSong(1))
                         Dim sArtist As String = Trim(sSong(2))
                         ' signtext goes onto the sign and breaks after the colon; signtitle is the

@@ -91,6 +91,7 @@ Partial Public Class Form1
             For Each line As String In aLines
                 ' An empty piece comes from a blank or last line and is skipped.
                 If Not line = Nothing Then
+                    Dim isthere As Boolean = False
                     For Each citizen As Object In UsersArr
                         ' Only the first entry with a matching number is used, because of Exit
                         ' For.
@@ -101,12 +102,17 @@ Partial Public Class Form1
                             Else
                                 listnames &= "#" & citizen(0) & " does not exist" & vbCr
                             End If
+                            isthere = True
                             Exit For
                         End If
                     Next
+                    ' As in the Build list, a number with no entry in UsersArr is reported too.
+                    If isthere = False Then
+                        listnames &= "#" & line & " does not exist" & vbCr
+                    End If
                 End If
             Next
-            ' This drops the final vbCr. If nothing matched, listnames is still Nothing, this line
+            ' This drops the final vbCr. With an empty box listnames is still Nothing, this line
             ' throws, and the empty Catch means no message box appears.
             listnames = listnames.Substring(0, listnames.Length - 1)
             MsgBox(listnames)
@@ -120,6 +126,7 @@ Partial Public Class Form1
             Dim aLines() As String = txtEject.Text.Split({vbCrLf, vbLf}, StringSplitOptions.None)
             For Each line As String In aLines
                 If Not line = Nothing Then
+                    Dim isthere As Boolean = False
                     For Each citizen As Object In UsersArr
                         If citizen(0) = line Then
                             If Not citizen(1) = Nothing Then
@@ -127,9 +134,13 @@ Partial Public Class Form1
                             Else
                                 listnames &= "#" & citizen(0) & " does not exist" & vbCr
                             End If
+                            isthere = True
                             Exit For
                         End If
                     Next
+                    If isthere = False Then
+                        listnames &= "#" & line & " does not exist" & vbCr
+                    End If
                 End If
             Next
             listnames = listnames.Substring(0, listnames.Length - 1)
@@ -149,14 +160,14 @@ Partial Public Class Form1
                         If citizen(0) = line Then
                             If Not citizen(1) = Nothing Then
                                 listnames &= "Number " & citizen(0) & " is citizen  " & citizen(1) & vbCr
-                                isthere = True
                             Else
                                 listnames &= "#" & citizen(0) & " does not exist" & vbCr
                             End If
+                            isthere = True
                             Exit For
                         End If
                     Next
-                    ' isthere is set only when a name was found. Numbers with no entry in UsersArr
+                    ' isthere is set when the number was found. Numbers with no entry in UsersArr
                     ' are still reported.
                     If isthere = False Then
                         listnames &= "#" & line & " does not exist" & vbCr

@@ -76,14 +76,15 @@ Partial Public Class Form1
                 tcolor = Color.DarkSlateBlue
         End Select
 
-        Dim Font As Font = New Font(rtfLog.Font, FontStyle.Bold)
+        ' Made once (Static) and used for every bold entry.
+        Static Font As Font = New Font(rtfLog.Font, FontStyle.Bold)
 
         ' The caret moves to the end before and after inserting, so entries append in order and
         ' later text does not land mid-log.
         rtfLog.SelectionStart = Len(rtfLog.Text)
         rtfLog.SelectionHangingIndent = 120
         rtfLog.SelectionColor = tcolor
-        If bold = True Then rtfLog.SelectionFont = Font
+        If bold = True Then rtfLog.SelectionFont = Font Else rtfLog.SelectionFont = rtfLog.Font
         rtfLog.SelectedText = mesg & vbNewLine
         rtfLog.SelectionStart = Len(rtfLog.Text)
 
@@ -390,21 +391,26 @@ Partial Public Class Form1
 
                         If result1 = AW.Result.IERROR_UNV_NOT_INITIALIZED Then
                             MsgBox("SDK API has not been initialized", vbCritical)
-                            ' Exiting here skips DisableControls, so bol_BotRunning stays False.
+                            ' As on a refused login, KillBot ends the bot before exiting, and
+                            ' bol_BotRunning stays False.
+                            KillBot()
                             Exit Sub
                         End If
 
                         If result1 = AW.Result.IERROR_UNV_NO_INSTANCE Then
                             MsgBox("No instance", vbCritical)
+                            KillBot()
                             Exit Sub
                         End If
 
                         If result1 = AW.Result.IERROR_UNV_DISCONNECTED Then
                             MsgBox("Connection to the server is down", vbCritical)
+                            KillBot()
                             Exit Sub
                         End If
 
                         MsgBox(result1.ToString, vbCritical)
+                        KillBot()
                         Exit Sub
                     End If
 
@@ -438,7 +444,7 @@ Partial Public Class Form1
                     End If
                 Next
 
-                Trim(bright)
+                bright = Trim(bright)
                 Dim writer As New StreamWriter(Application.StartupPath & "\BuildRights.txt")
                 writer.Write(bright)
                 writer.Close()
@@ -468,6 +474,7 @@ Partial Public Class Form1
 
             ' On any error the instance is disposed and cleared, so the next AWworld call builds a
             ' new one; errors while disposing are ignored.
+            WriteLog("Error_Log.txt", "AWworld - " & ex.Message)
             Try
                 greeterAW.Dispose()
                 greeterAW = Nothing
@@ -488,8 +495,8 @@ Partial Public Class Form1
         Dim port As Integer = 6670
         Dim ip As System.Net.IPAddress = System.Net.Dns.GetHostAddresses(universe)(0)
 
+        Dim p As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
         Try
-            Dim p As New Net.Sockets.Socket(Net.Sockets.AddressFamily.InterNetwork, Net.Sockets.SocketType.Stream, Net.Sockets.ProtocolType.Tcp)
 
             p.Connect(ip, port)
 
@@ -499,6 +506,7 @@ Partial Public Class Form1
             End If
 
         Catch err As Net.Sockets.SocketException
+            p.Close()
             If (err.ErrorCode = 10061) Then
                 Return "False"
             Else

@@ -113,8 +113,7 @@ Partial Public Class Form1
             Dim strCity As String = Nothing
             Dim strState As String = Nothing
             ' Without an address GeoString stays Nothing and the notices go out without a place.
-            ' Otherwise it must hold at least one "|"; with no separator strArr(1) throws, and the
-            ' Catch below ends the handler before the log line and the notices.
+            ' Otherwise it holds GeoLocation's fields, empty ones when the lookup failed.
             If bol_GeoIP = True And GeoString <> Nothing Then
                 Dim strArr() As String
                 strArr = GeoString.Split("|")

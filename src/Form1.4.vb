@@ -630,8 +630,9 @@ Partial Public Class Form1
 
     Public Function NameExists(ByVal substring As String) As Boolean
 
-        For Each item As String In arr_JumpPoints
-            If item.Contains(substring) Then
+        ' Each entry is {citizen, name, coordinates}; the name is searched.
+        For Each item As String() In arr_JumpPoints
+            If item(1).Contains(substring) Then
 
                 Return True
             End If

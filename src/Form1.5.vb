@@ -135,7 +135,7 @@ Partial Public Class Form1
                 greeterAW.ConsoleMessage(session)
             End If
         Catch ex As Exception
-
+            WriteLog("Error_Log.txt", "JumpCreate - " & ex.Message)
         End Try
     End Sub
 
@@ -260,6 +260,10 @@ Partial Public Class Form1
     Private Sub JumpRandom(ByVal session As Integer)
         Try
             Dim CountCollection As Integer = arr_JumpPoints.Count
+            If CountCollection = 0 Then
+                BotReply(session, "No jump points are created!")
+                Exit Sub
+            End If
             Dim rand As Integer = GetRandom(0, CountCollection)
             ' GetRandom's upper bound is exclusive, so passing Count gives an index from 0 to
             ' Count - 1.
@@ -369,8 +373,13 @@ Partial Public Class Form1
                 End If
             Next
 
-            ' This drops the trailing ", " left by the loop above.
-            jumps = jumps.Substring(0, jumps.Length - 2)
+            ' This drops the trailing ", " left by the loop above. Without points the list reads
+            ' "none".
+            If jumps = Nothing Then
+                jumps = "none"
+            Else
+                jumps = jumps.Substring(0, jumps.Length - 2)
+            End If
             Dim jumpMessage As String = Nothing
 
             greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
@@ -398,6 +407,8 @@ Partial Public Class Form1
                     ' separator that starts at or before that index. For example, a ", " at index
                     ' 240 yields a 242-character piece that includes the separator.
                     Dim SubStringLenght As Integer = message.LastIndexOf(", ", MaxLength)
+                    ' Without a ", " the piece is cut at the cap.
+                    If SubStringLenght = -1 Then SubStringLenght = MaxLength - 2
 
                     If SubStringLenght > -1 Then
                         Dim consoleMsg As String = message.Substring(0, SubStringLenght + 2)

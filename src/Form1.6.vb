@@ -33,6 +33,7 @@ Partial Public Class Form1
                 End If
                 greeterAW.Attributes.ConsoleMessage = msg
                 greeterAW.ConsoleMessage(session)
+                Exit Sub
             End If
 
             ' Drops the trailing ", " left by the last append.
@@ -66,6 +67,8 @@ Partial Public Class Form1
                     ' such ", " at index 250, a 252-character chunk is sent and 48 characters
                     ' remain.
                     index = line.LastIndexOf(", ", limit)
+                    ' Without a ", " the chunk is cut at the limit.
+                    If index = -1 Then index = limit - 2
                     If (index > -1) Then
                         Dim segment As String = line.Substring(0, index + 2)
                         line = line.Remove(0, index + 2)
@@ -126,6 +129,8 @@ Partial Public Class Form1
                             Dim line As String = msg2
                             Do While (line.Length > limit)
                                 index = line.LastIndexOf(", ", limit)
+                                ' Without a ", " the chunk is cut at the limit.
+                                If index = -1 Then index = limit - 2
                                 If (index > -1) Then
                                     Dim segment As String = line.Substring(0, index + 2)
                                     line = line.Remove(0, index + 2)
@@ -196,6 +201,8 @@ Partial Public Class Form1
                 Dim line As String = msg
                 Do While (line.Length > limit)
                     index = line.LastIndexOf(", ", limit)
+                    ' Without a ", " the chunk is cut at the limit.
+                    If index = -1 Then index = limit - 2
                     If (index > -1) Then
                         Dim segment As String = line.Substring(0, index + 2)
                         line = line.Remove(0, index + 2)
@@ -245,6 +252,8 @@ Partial Public Class Form1
                             Dim line As String = msg2
                             Do While (line.Length > limit)
                                 index = line.LastIndexOf(", ", limit)
+                                ' Without a ", " the chunk is cut at the limit.
+                                If index = -1 Then index = limit - 2
                                 If (index > -1) Then
                                     Dim segment As String = line.Substring(0, index + 2)
                                     line = line.Remove(0, index + 2)
@@ -303,6 +312,8 @@ Partial Public Class Form1
                 Dim line As String = msg
                 Do While (line.Length > limit)
                     index = line.LastIndexOf(", ", limit)
+                    ' Without a ", " the chunk is cut at the limit.
+                    If index = -1 Then index = limit - 2
                     If (index > -1) Then
                         Dim segment As String = line.Substring(0, index + 2)
                         line = line.Remove(0, index + 2)
@@ -377,6 +388,8 @@ Partial Public Class Form1
                 Dim line As String = msg
                 Do While (line.Length > limit)
                     index = line.LastIndexOf(", ", limit)
+                    ' Without a ", " the chunk is cut at the limit.
+                    If index = -1 Then index = limit - 2
                     If (index > -1) Then
                         Dim segment As String = line.Substring(0, index + 2)
                         line = line.Remove(0, index + 2)
@@ -440,6 +453,8 @@ Partial Public Class Form1
                 Dim line As String = msg
                 Do While (line.Length > limit)
                     index = line.LastIndexOf(", ", limit)
+                    ' Without a ", " the chunk is cut at the limit.
+                    If index = -1 Then index = limit - 2
                     If (index > -1) Then
                         Dim segment As String = line.Substring(0, index + 2)
                         line = line.Remove(0, index + 2)

@@ -304,6 +304,9 @@ Partial Public Class Form1
                             Case Result.FailureTooFrequent
                                 WriteLog("Error_Log.txt", "JumpTeleport - Would exceed the maximum number of operations per second")
                                 Exit Sub
+                            Case Else
+                                WriteLog("Error_Log.txt", "JumpTeleport - " & TeleportResults.ToString)
+                                Exit Sub
                         End Select
                     End If
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
@@ -339,7 +342,7 @@ Partial Public Class Form1
             End If
             greeterAW.ConsoleMessage(session)
         Catch ex As Exception
-
+            WriteLog("Error_Log.txt", "JumpTeleport - " & ex.Message)
         End Try
     End Sub
 #End Region

@@ -47,11 +47,11 @@ Partial Public Class Form1
                 ' space within the first 255 characters. If there is no such space, nothing is
                 ' removed and the same text is searched again on the next pass.
                 stringlen = bigstring.LastIndexOf(" ", strLen)
-                ' At most three pieces are sent from the loop. On the fourth pass the sub returns,
-                ' and the remaining text and the tabbed last piece are never sent. A long message
-                ' with no early space therefore sends nothing.
+                ' At most three pieces are sent from the loop. On the fourth pass the loop ends,
+                ' and the rest goes out as the tabbed last piece. A long message with no early
+                ' space goes out whole that way.
                 If n > 3 Then
-                    Exit Sub
+                    Exit Do
                 End If
                 If stringlen > -1 Then
                     substring = bigstring.Substring(0, stringlen)
@@ -133,6 +133,7 @@ Partial Public Class Form1
 
 
         Catch ex As Exception
+            WriteLog("Error_Log.txt", "CitNum - " & ex.Message)
         End Try
     End Sub
     ' Имя по номеру
@@ -169,7 +170,8 @@ Partial Public Class Form1
                         Next s
                     End If
                     ' In VB, an empty string equals Nothing, so a list entry with an empty name is
-                    ' treated as not found. The error is sent only when no name was found.
+                    ' treated as not found. The error is sent only when no name was found; a name
+                    ' from the list is answered as a lookup is.
                     If nickname = Nothing Then
 
                         greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
@@ -178,6 +180,12 @@ Partial Public Class Form1
                         greeterAW.Attributes.ConsoleMessage = "Error: Not authorized to perform the operation!"
                         greeterAW.ConsoleMessage(session)
 
+                    Else
+                        greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
+                        greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
+                        greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
+                        greeterAW.Attributes.ConsoleMessage = "Number " & num & " is citizen " & nickname
+                        greeterAW.ConsoleMessage(session)
                     End If
                 Case 444
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
@@ -205,6 +213,7 @@ Partial Public Class Form1
                     greeterAW.ConsoleMessage(session)
             End Select
         Catch ex As Exception
+            WriteLog("Error_Log.txt", "CitName - " & ex.Message)
         End Try
     End Sub
 #End Region

@@ -149,9 +149,8 @@ Partial Public Class Form1
             End If
 
             Dim _worldname As String = greeterAW.Attributes.WorldName
-            ' The field indices here must match the join order in GeoLocation. If the stored
-            ' string is an error message from GeoLocation, it has no "|" separators, so indexing
-            ' throws and the outer handler only logs it. The asker then gets no reply.
+            ' The field indices here must match the join order in GeoLocation. A failed lookup
+            ' stored 15 empty fields, so the info goes out without a place.
             Dim _countrysplit() As String = _data.Split("|")
             Dim _country1 As String = _countrysplit(1)
             Dim _country2 As String = _countrysplit(0)
@@ -285,7 +284,7 @@ Partial Public Class Form1
                         Dim latitude As String = CStr(json("latitude"))
                         Dim longitude As String = CStr(json("longitude"))
                         ' If the response has no "location" object, this indexing throws and the
-                        ' function returns the exception message.
+                        ' function returns the empty fields.
                         Dim location_capital As String = CStr(json("location")("capital"))
                         Dim location_calling_code As String = CStr(json("location")("calling_code"))
                         Dim location_is_eu As String = CStr(json("location")("is_eu"))
@@ -298,9 +297,9 @@ Partial Public Class Form1
                 End Using
             End Using
         Catch ex As Exception
-            ' Failures return the bare message instead of the joined fields, so a caller can only
-            ' tell them apart by the field count after splitting.
-            Return ex.Message
+            ' A failed lookup gives the 15 fields empty, as for an address with no known place, so
+            ' the callers' split still finds every field.
+            Return New String("|"c, 14)
         End Try
     End Function
 

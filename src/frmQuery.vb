@@ -82,6 +82,7 @@ Friend Class frmQuery
             AddHandler queryObject.EventCellObject, AddressOf queryBot_EventCellObject
             lblStatus.Text = "Instance created...."
         Catch
+            DestroyBot()
             Exit Sub
         End Try
 
@@ -106,10 +107,15 @@ Friend Class frmQuery
         'Enter world
         Try
             lblStatus.Text = "Entering world....."
-            queryObject.Enter(Trim(txtWorld.Text))
+            ' A world that is not entered (a wrong name, or a failed login before) ends the query
+            ' here, and the reason stays in lblStatus.
+            If queryObject.Enter(Trim(txtWorld.Text)) <> Result.Success Then Throw New Exception("Unable to enter the world " & Trim(txtWorld.Text))
             lblStatus.Text = "Entered world successfully....."
             Application.DoEvents()
-        Catch
+        Catch ex As Exception
+            DestroyBot()
+            lblStatus.Text = ex.Message
+            Exit Sub
         End Try
 
         '-----------------------------
@@ -147,6 +153,8 @@ Friend Class frmQuery
                     queryObject.Query5x5(query_x, query_z, sequence)
                 End If
             Catch
+                ' A failing query ends the loop as Stop does, so it cannot spin forever.
+                queryStop = True
             End Try
         Loop Until queryObject.GetBool(Attributes.QueryComplete) = True OrElse queryStop = True
 

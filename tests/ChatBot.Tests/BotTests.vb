@@ -37,13 +37,18 @@ Public Class LoginTests
     <Fact>
     Public Sub EjectHoldersAreToldWhoEntersWithAddressAndPlace()
         Using w As New World()
-            Dim alice = w.Join("Alice 100 100 10.1.2.3")
+            Dim alice As New Person("Alice 100 100 10.1.2.3")
+            w.People.Add(alice)
+            Assert.EndsWith(" No other users in the world!", alice.WaitFor("in the world"))
             Dim bob As New Person("Bob 101 101 10.1.2.4")
             w.People.Add(bob)
             Dim notice = alice.WaitFor("Bob did just enter")
             Assert.Contains("IP: 10.1.2.4 *Sweden*", notice)
             Assert.Contains("cit#: 101", notice)
             Assert.False(bob.Got("did just enter"))
+            Dim admin As New Person("Admin 1 1 10.1.2.1")
+            w.People.Add(admin)
+            Assert.EndsWith(" Users in the world: Alice (E) *SE*, Bob *SE*", admin.WaitFor("in the world"))
         End Using
     End Sub
 
@@ -119,12 +124,17 @@ Public Class ChatTests
     Public Sub TheChatFilterLoadedByItsButtonStarsItsWords()
         Using w As New World(files:={"filter.txt", "heck"})
             w.Bot.chkChatFilter.Checked = True
-            File.WriteAllText(Path.Combine(World.Folder, "filter.txt"), "darn" & vbLf)
+            File.WriteAllText(Path.Combine(World.Folder, "filter.txt"), "darn" & vbLf & vbLf & "drat" & vbLf)
             w.Bot.btnLoadChatfilter.PerformClick()
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
             Dim bob = w.Join("Bob 101 101 10.1.2.4")
-            alice.Send("say heck, Darn it")
-            Assert.EndsWith("Alice:" & vbTab & "heck, **** it", bob.WaitFor("Alice:" & vbTab))
+            alice.Send("say heck, Darn it, drat")
+            Assert.EndsWith("Alice:" & vbTab & "heck, **** it, ****", bob.WaitFor("Alice:" & vbTab))
+            ' A file without words filters nothing, and chat still goes on.
+            File.WriteAllText(Path.Combine(World.Folder, "filter.txt"), "")
+            w.Bot.btnLoadChatfilter.PerformClick()
+            alice.Send("say darn")
+            Assert.EndsWith("Alice:" & vbTab & "darn", bob.WaitFor("Alice:" & vbTab))
         End Using
     End Sub
 
@@ -234,6 +244,7 @@ Public Class CommandTests
             Dim alice = w.Join("Alice 100 100 10.1.2.3")
             Dim guest = w.Join("""Guest"" 0 0 10.1.2.9")
             Dim ini As String = Path.Combine(World.Folder, "JumpPoints.ini")
+            alice.Ask("<jump list", "You have these jump points: none")
             alice.Send("move 3000 0 12000 900")
             alice.Ask("<jump create home", "A jump point named ""home"" has been created")
             Assert.Contains("home=12N 3W 0a 90", File.ReadAllText(ini))

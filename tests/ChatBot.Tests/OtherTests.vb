@@ -46,6 +46,14 @@ Public Class QueryTests
             Assert.Equal("testworld", query.txtWorld.Text)
             Assert.StartsWith("Query complete", query.lblStatus.Text)
             Assert.Contains(query.dg.Rows.Cast(Of DataGridViewRow), Function(r) CStr(r.Cells(1).Value).Contains("pp16.rwx"))
+            ' A world that cannot be entered ends the query at once (Stop is clicked after 10 s).
+            query.txtWorld.Text = "nowhere"
+            Dim stopper As New Timer With {.Interval = 10000, .Enabled = True}
+            AddHandler stopper.Tick, Sub() query.btnStop.PerformClick()
+            query.Button1.PerformClick()
+            World.PumpUntil(Function() query.Button1.Visible, 15)
+            stopper.Dispose()
+            Assert.Equal("Unable to enter the world nowhere", query.lblStatus.Text)
             query.Close()
         End Using
     End Sub
@@ -103,6 +111,20 @@ Public Class RightsTests
                 list(0).Text = "101" & vbLf & "1" & vbLf
                 Assert.Equal("Number 101 is citizen  Bob" & vbCr & "Number 1 is citizen  Admin", Assert.Single(World.AnswerMessageBoxes(Sub() button.PerformClick())))
             Next
+        End Using
+    End Sub
+End Class
+
+Public Class NameListTests
+
+    <Fact>
+    Public Sub ANewNameIsSavedAndTheOthersKeepTheirTimes()
+        Using w As New World(files:={"Users.txt", "100 Alicia [2020-01-01 10:00:00]" & vbLf & "101 Bob [2020-01-02 11:00:00]" & vbLf})
+            w.Bot.chkNameDB.Checked = True
+            w.Join("Alice 100 100 10.1.2.3")
+            Dim lines = File.ReadAllLines(Path.Combine(World.Folder, "Users.txt"))
+            Assert.StartsWith("100 Alice [", lines(0))
+            Assert.Equal("101 Bob [2020-01-02 11:00:00]", lines(1))
         End Using
     End Sub
 End Class
