@@ -21,9 +21,9 @@ Partial Public Class Form1
         Dim str_name As String = sender.Attributes.AvatarName
         Dim int_Citizen As Integer = sender.Attributes.AvatarCitizen
         Dim int_privilege As Integer = sender.Attributes.AvatarPrivilege
-        Dim b_DE As Boolean = sender.HasWorldRight(int_privilege, Attributes.AVDomain)
-        Dim b_Eject As Boolean = sender.HasWorldRight(int_privilege, Attributes.AVEject)
-        Dim b_PS As Boolean = sender.HasWorldRight(int_privilege, Attributes.AVPSHide)
+        Dim b_DE As Boolean = sender.HasWorldRight(int_privilege, Attributes.WorldEminentDomainRight)
+        Dim b_Eject As Boolean = sender.HasWorldRight(int_privilege, Attributes.WorldEjectRight)
+        Dim b_PS As Boolean = sender.HasWorldRight(int_privilege, Attributes.WorldPublicSpeakerRight)
         Dim b_Owner As Boolean = False
         If int_privilege = 1 Then
             b_Owner = True
@@ -148,7 +148,7 @@ Partial Public Class Form1
             sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
             ' BotColor is a string converted implicitly to an Integer ARGB value, so it must hold
             ' a number.
-            sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+            sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
             If bol_botname = True Then
                 sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & str_says_hi
             ElseIf bol_Tab = True Then
@@ -163,7 +163,7 @@ Partial Public Class Form1
             If bol_chat = True Then
                 sender.Attributes.ConsoleBold = bol_BoldBotEntry
                 sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
-                sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+                sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
                 If bol_botname = True Then
                     sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & "Your chat is set to locally."
                 ElseIf bol_Tab = True Then
@@ -175,7 +175,7 @@ Partial Public Class Form1
             Else
                 sender.Attributes.ConsoleBold = bol_BoldBotEntry
                 sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
-                sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+                sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
                 If bol_botname = True Then
                     sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & "Your chat is set to globally."
                 ElseIf bol_Tab = True Then
@@ -191,7 +191,7 @@ Partial Public Class Form1
             If b_PS = True And bol_autopsh = True Then
                 sender.Attributes.ConsoleBold = bol_BoldBotEntry
                 sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
-                sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+                sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
                 If bol_botname = True Then
                     sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & "You have bold chat turned off."
                 ElseIf bol_Tab = True Then
@@ -207,7 +207,7 @@ Partial Public Class Form1
         If int_privilege = 1 And chkAwiAdmin.Checked = True Then
             sender.Attributes.ConsoleBold = bol_BoldBotEntry
             sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
-            sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+            sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
             If bol_botname = True Then
                 sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & "You have Admin rights to this bot. Use the: " & Chr(34) & str_prefix & "help" & Chr(34) & " command for more info."
             ElseIf bol_Tab = True Then
@@ -221,7 +221,7 @@ Partial Public Class Form1
                 If int_Citizen = i_admin Then
                     sender.Attributes.ConsoleBold = bol_BoldBotEntry
                     sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
-                    sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+                    sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
                     If bol_botname = True Then
                         sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & "You have Admin rights to this bot. Use the: " & Chr(34) & str_prefix & "help" & Chr(34) & " command for more info."
                     ElseIf bol_Tab = True Then
@@ -234,7 +234,7 @@ Partial Public Class Form1
                     If chkOptionsDisabled.Checked = True Then
                         sender.Attributes.ConsoleBold = bol_BoldBotEntry
                         sender.Attributes.ConsoleItalics = bol_ItalicBotEntry
-                        sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColor), AW.Color)
+                        sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColor)
                         If bol_botname = True Then
                             sender.Attributes.ConsoleMessage = "[" & txtBotName.Text & "]:" & vbTab & "Local chat, Mute and user location is disabled."
                         ElseIf bol_Tab = True Then
@@ -288,7 +288,7 @@ Partial Public Class Form1
                 End If
                 sender.Attributes.ConsoleBold = bol_BoldBotInfo
                 sender.Attributes.ConsoleItalics = bol_ItalicBotInfo
-                sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColorInfo), AW.Color)
+                sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColorInfo)
                 ' Messages are capped at 254 characters. Longer lists are split after the last ",
                 ' " found searching back from index 254, so no name is cut.
                 If str_users_ar.Length <= 254 Then
@@ -336,7 +336,7 @@ Partial Public Class Form1
                 End If
                 sender.Attributes.ConsoleBold = bol_BoldBotInfo
                 sender.Attributes.ConsoleItalics = bol_ItalicBotInfo
-                sender.Attributes.ConsoleColor = CType(System.Drawing.Color.FromArgb(BotColorInfo), AW.Color)
+                sender.Attributes.ConsoleColor = System.Drawing.Color.FromArgb(BotColorInfo)
                 If str_users_ar.Length <= 254 Then
                     sender.Attributes.ConsoleMessage = str_users_ar
                     sender.ConsoleMessage(int_Session)

@@ -1,8 +1,8 @@
-Imports AW.Core
+Imports AW
 Imports Zalvelix
 
 Imports Newtonsoft.Json
-Imports AutoUpdateNS
+Imports AutoUpdate
 Imports Ionic
 Imports System.Net.Mail
 Imports Ionic.Zip
@@ -82,7 +82,7 @@ Partial Public Class Form1
             Dim citResult As AW.Result = greeterAW.CitizenAttributesByName(name)
             Dim numberuser As String
             Select Case citResult
-                Case AW.Result.OK
+                Case AW.Result.Success
                     numberuser = greeterAW.Attributes.CitizenNumber
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
@@ -92,7 +92,7 @@ Partial Public Class Form1
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
                     greeterAW.Attributes.ConsoleMessage = "Citizen " & name & " is number " & numberuser
                     greeterAW.ConsoleMessage(session)
-                Case AW.Result.CitizenNotFound
+                Case AW.Result.IERROR_NO_CITIZEN
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
@@ -104,19 +104,19 @@ Partial Public Class Form1
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
                     greeterAW.Attributes.ConsoleMessage = "Error: Not authorized to perform the operation!"
                     greeterAW.ConsoleMessage(session)
-                Case 444
+                Case AW.Result.IERROR_UNV_NOT_INITIALIZED
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
                     greeterAW.Attributes.ConsoleMessage = "Not initialized!"
                     greeterAW.ConsoleMessage(session)
-                Case 445
+                Case AW.Result.IERROR_UNV_NO_INSTANCE
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
                     greeterAW.Attributes.ConsoleMessage = "No instance!"
                     greeterAW.ConsoleMessage(session)
-                Case 439
+                Case AW.Result.IERROR_UNV_DISCONNECTED
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
@@ -143,7 +143,7 @@ Partial Public Class Form1
         Try
             citResult = greeterAW.CitizenAttributesByNumber(num)
             Select Case citResult
-                Case AW.Result.OK
+                Case AW.Result.Success
                     nickname = greeterAW.Attributes.CitizenName
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
@@ -151,7 +151,7 @@ Partial Public Class Form1
                     greeterAW.Attributes.ConsoleMessage = "Number " & num & " is citizen " & nickname
                     greeterAW.ConsoleMessage(session)
 
-                Case AW.Result.CitizenNotFound
+                Case AW.Result.IERROR_NO_CITIZEN
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
@@ -187,19 +187,19 @@ Partial Public Class Form1
                         greeterAW.Attributes.ConsoleMessage = "Number " & num & " is citizen " & nickname
                         greeterAW.ConsoleMessage(session)
                     End If
-                Case 444
+                Case AW.Result.IERROR_UNV_NOT_INITIALIZED
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
                     greeterAW.Attributes.ConsoleMessage = "Error: Not initialized!"
                     greeterAW.ConsoleMessage(session)
-                Case 445
+                Case AW.Result.IERROR_UNV_NO_INSTANCE
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)
                     greeterAW.Attributes.ConsoleMessage = "Error: No instance!"
                     greeterAW.ConsoleMessage(session)
-                Case 439
+                Case AW.Result.IERROR_UNV_DISCONNECTED
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Color.FromArgb(BotColorInfo)

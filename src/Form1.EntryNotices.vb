@@ -54,9 +54,9 @@ Partial Public Class Form1
             'get the current time
             Dim time As DateTime = TimeVRT()
             'check privileges
-            Dim bolDoor As Boolean = sender.HasWorldRight(PrivNum, CType(51, AW.Attributes))
-            Dim bolLocker As Boolean = sender.HasWorldRight(PrivNum, CType(68, AW.Attributes))
-            Dim bolPS As Boolean = sender.HasWorldRight(PrivNum, CType(60, AW.Attributes))
+            Dim bolDoor As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldEminentDomainRight)
+            Dim bolLocker As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldEjectRight)
+            Dim bolPS As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldPublicSpeakerRight)
             Dim bolGod As Boolean = False
             ' Privilege number "1" replaces the whole label with "AW God!".
             If PrivNum = "1" Then

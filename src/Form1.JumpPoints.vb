@@ -199,8 +199,8 @@ Partial Public Class Form1
                     aw_result = greeterAW.CitizenAttributesByNumber(Item(0))
                     ' If the lookup fails and neither branch below sets ci, ci stays Nothing and
                     ' the reply shows an empty creator name.
-                    If aw_result <> 0 Then
-                        If aw_result = 32 Then
+                    If aw_result <> AW.Result.Success Then
+                        If aw_result = AW.Result.InsufficientPrivilege Then
                             ' The local name list is consulted only when chkNameDB is checked.
                             ' Each entry there holds the citizen number at index 0 and the name at
                             ' index 1.
@@ -212,7 +212,7 @@ Partial Public Class Form1
                                     End If
                                 Next
                             End If
-                        ElseIf aw_result = 3 Then
+                        ElseIf aw_result = AW.Result.IERROR_NO_CITIZEN Then
                             ci = "*No Such Citizen*"
                         End If
                     Else
@@ -322,17 +322,17 @@ Partial Public Class Form1
 
             ' Only these four codes are logged and end the method without a reply. Any other
             ' nonzero result still falls through and sends the visiting message.
-            If aw_result <> 0 Then
-                If aw_result = 444 Then '// SDK API not initialized '
+            If aw_result <> AW.Result.Success Then
+                If aw_result = AW.Result.IERROR_UNV_NOT_INITIALIZED Then
                     WriteLog("Error_Log.txt", "JumpRandom - SDK API has not been initialized")
                     Exit Sub
-                ElseIf aw_result = 445 Then
+                ElseIf aw_result = AW.Result.IERROR_UNV_NO_INSTANCE Then
                     WriteLog("Error_Log.txt", "JumpRandom - No instance")
                     Exit Sub
-                ElseIf aw_result = 439 Then
+                ElseIf aw_result = AW.Result.IERROR_UNV_DISCONNECTED Then
                     WriteLog("Error_Log.txt", "JumpRandom - Connection to the server is down")
                     Exit Sub
-                ElseIf aw_result = 401 Then
+                ElseIf aw_result = AW.Result.FailureTooFrequent Then
                     WriteLog("Error_Log.txt", "JumpRandom - Would exceed the maximum number of operations per second")
                     Exit Sub
                 End If

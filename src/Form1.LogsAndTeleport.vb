@@ -292,13 +292,13 @@ Partial Public Class Form1
                     ' shows. The method then ends without telling the user.
                     If TeleportResults <> Result.Success Then
                         Select Case (TeleportResults)
-                            Case Result.FailureNoSDK
+                            Case Result.IERROR_UNV_NOT_INITIALIZED
                                 WriteLog("Error_Log.txt", "JumpTeleport - SDK API has not been initialized")
                                 Exit Sub
-                            Case Result.FailureNoInstance
+                            Case Result.IERROR_UNV_NO_INSTANCE
                                 WriteLog("Error_Log.txt", "JumpTeleport - No instance")
                                 Exit Sub
-                            Case Result.FailureConnectionDown
+                            Case Result.IERROR_UNV_DISCONNECTED
                                 WriteLog("Error_Log.txt", "JumpTeleport - Connection to the server is down")
                                 Exit Sub
                             Case Result.FailureTooFrequent

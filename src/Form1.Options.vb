@@ -471,21 +471,21 @@ Partial Public Class Form1
             txtLog.SelectedText = Now & " - Bot rebooted by " & citizen.ToString & vbNewLine
 
             greeterAW.Attributes.WorldDisableChat = False
-            Dim Result As AW.Result = greeterAW.WorldAttributesChange()
+            Dim res As AW.Result = greeterAW.WorldAttributesChange()
 
-            If Result <> 0 Then
-                Select Case Result
-                    Case 444
+            If res <> Result.Success Then
+                Select Case res
+                    Case Result.IERROR_UNV_NOT_INITIALIZED
                         WriteLog("Error_Log.txt", "Reboot - SDK API has not been initialized")
                         Exit Select
-                    Case 445
+                    Case Result.IERROR_UNV_NO_INSTANCE
                         WriteLog("Error_Log.txt", "Reboot - No instance")
                         Exit Select
-                    Case 439
+                    Case Result.IERROR_UNV_DISCONNECTED
                         WriteLog("Error_Log.txt", "Reboot - Connection to the server is down")
                         Exit Select
                     Case Else
-                        WriteLog("Error_Log.txt", "Reboot - " & Result.ToString)
+                        WriteLog("Error_Log.txt", "Reboot - " & res.ToString)
                         Exit Select
                 End Select
             End If

@@ -332,9 +332,9 @@ Partial Public Class Form1
                 res = greeterAW.WorldAttributesChange()
                 If res = Result.Success Then
 
-                ElseIf res = Result.SDKNotInit Then
+                ElseIf res = Result.IERROR_UNV_NOT_INITIALIZED Then
 
-                ElseIf res = Result.NoInstance Then
+                ElseIf res = Result.IERROR_UNV_NO_INSTANCE Then
 
                 End If
             End If
@@ -561,13 +561,13 @@ Partial Public Class Form1
                 res = greeterAW.WorldAttributesChange()
                 If res = Result.Success Then
 
-                ElseIf res = Result.SDKNotInit Then
+                ElseIf res = Result.IERROR_UNV_NOT_INITIALIZED Then
                     WriteLog("Error_Log.txt", "KillBot - SDK API has not been initialized")
 
-                ElseIf res = Result.NoInstance Then
+                ElseIf res = Result.IERROR_UNV_NO_INSTANCE Then
                     WriteLog("Error_Log.txt", "KillBot - No instance")
 
-                ElseIf res = Result.ConnectionDown Then
+                ElseIf res = Result.IERROR_UNV_DISCONNECTED Then
                     WriteLog("Error_Log.txt", "KillBot - Connection to the server is down")
                 Else
                     WriteLog("Error_Log.txt", "KillBot - " & res.ToString)
@@ -600,13 +600,13 @@ Partial Public Class Form1
                 res = greeterAW.WorldAttributesChange()
                 If res = Result.Success Then
 
-                ElseIf res = Result.SDKNotInit Then
+                ElseIf res = Result.IERROR_UNV_NOT_INITIALIZED Then
                     WriteLog("Error_Log.txt", "KillBot - SDK API has not been initialized")
 
-                ElseIf res = Result.NoInstance Then
+                ElseIf res = Result.IERROR_UNV_NO_INSTANCE Then
                     WriteLog("Error_Log.txt", "KillBot - No instance")
 
-                ElseIf res = Result.ConnectionDown Then
+                ElseIf res = Result.IERROR_UNV_DISCONNECTED Then
                     WriteLog("Error_Log.txt", "KillBot - Connection to the server is down")
 
                 Else

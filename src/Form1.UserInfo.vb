@@ -126,15 +126,14 @@ Partial Public Class Form1
                     Dim citizenName2 As String
                     Dim rightRes As Result = greeterAW.CitizenAttributesByNumber(citizen_type)
 
-                    ' Comparing an enum with Nothing tests for its zero value, the SDK's success
-                    ' code. On success the name is read from Attributes.CitizenName.
-                    If rightRes = Nothing Then
+                    ' On success the name is read from Attributes.CitizenName.
+                    If rightRes = Result.Success Then
                         citizenName2 = greeterAW.Attributes.CitizenName
                     Else
                         ' When the lookup is refused and the local name list is enabled, UsersArr
                         ' entries are matched as (number, name). In any other case the name stays
                         ' empty and the text shows " ()".
-                        If rightRes = Result.Unauthorized AndAlso chkNameDB.Checked Then
+                        If rightRes = Result.InsufficientPrivilege AndAlso chkNameDB.Checked Then
                             For Each UserAW In UsersArr
                                 If (UserAW(0) = citizen_type) Then
                                     citizenName2 = UserAW(1)

@@ -40,11 +40,11 @@ Namespace AW
         Public WorldName, WorldBuildRight As String
         Public WorldDisableChat, WorldCaretakerCapability As Boolean
 
-        Public Property ConsoleColor As Color
+        Public Property ConsoleColor As System.Drawing.Color
             Get
-                Return New Color With {.R = ConsoleRed, .G = ConsoleGreen, .B = ConsoleBlue}
+                Return System.Drawing.Color.FromArgb(ConsoleRed, ConsoleGreen, ConsoleBlue)
             End Get
-            Set(value As Color)
+            Set(value As System.Drawing.Color)
                 ConsoleRed = value.R : ConsoleGreen = value.G : ConsoleBlue = value.B
             End Set
         End Property
@@ -190,19 +190,19 @@ Namespace AW
         ' Sends one request with the named attributes and waits up to 5 s for its reply, whose
         ' fields are copied into the attributes.
         Private Function Ask(verb As String, extra As String, ParamArray names As String()) As Result
-            If disposed Then Return Result.NoInstance
-            If client Is Nothing OrElse down Then Return Result.ConnectionDown
+            If disposed Then Return Result.IERROR_UNV_NO_INSTANCE
+            If client Is Nothing OrElse down Then Return Result.IERROR_UNV_DISCONNECTED
             SyncLock gate
                 lastId += 1
                 Try
                     writer.WriteLine(verb & Wire.Field("n", lastId) & extra & attrs.Encode(names))
                 Catch
-                    Return Result.ConnectionDown
+                    Return Result.IERROR_UNV_DISCONNECTED
                 End Try
                 Dim deadline = DateTime.Now.AddSeconds(5)
                 Do While reply Is Nothing OrElse reply("n") <> CStr(lastId)
                     Dim left = deadline - DateTime.Now
-                    If down OrElse left.Ticks <= 0 OrElse Not Monitor.Wait(gate, left) Then Return Result.ConnectionDown
+                    If down OrElse left.Ticks <= 0 OrElse Not Monitor.Wait(gate, left) Then Return Result.IERROR_UNV_DISCONNECTED
                 Loop
             End SyncLock
             attrs.Apply(reply)
@@ -210,13 +210,13 @@ Namespace AW
         End Function
 
         Public Function Login() As Result Implements IInstance.Login
-            If disposed Then Return Result.NoInstance
+            If disposed Then Return Result.IERROR_UNV_NO_INSTANCE
             If client Is Nothing Then
                 Try
                     Connect()
                 Catch
                     client = Nothing
-                    Return Result.ConnectionDown
+                    Return Result.IERROR_UNV_DISCONNECTED
                 End Try
             End If
             Return Ask("login", "", "LoginName", "LoginOwner", "LoginPrivilegePassword")

@@ -1,4 +1,4 @@
-' Stands in for the Active Worlds SDK's value types: the Attributes and Result enums, Color,
+' Stands in for the Active Worlds SDK's value types: the Attributes and Result enums,
 ' InstanceAttributeException and the sector rule of Utility. Also compiled into stubs/Universe.
 Namespace AW
 
@@ -26,29 +26,17 @@ Namespace AW
         ObjectZ
         QueryComplete
         WorldEminentDomainRight = 51
-        AVDomain = 51
         WorldPublicSpeakerRight = 60
-        AVPSHide = 60
         WorldEjectRight = 68
-        AVEject = 68
     End Enum
 
     Public Enum Result
         Success = 0
-        OK = 0
-        CitizenNotFound = 3
         IERROR_NO_CITIZEN = 3
         InsufficientPrivilege = 32
-        Unauthorized = 32
         FailureTooFrequent = 401
-        ConnectionDown = 439
-        FailureConnectionDown = 439
         IERROR_UNV_DISCONNECTED = 439
-        SDKNotInit = 444
-        FailureNoSDK = 444
         IERROR_UNV_NOT_INITIALIZED = 444
-        NoInstance = 445
-        FailureNoInstance = 445
         IERROR_UNV_NO_INSTANCE = 445
         IERROR_CITIZEN_EXPIRED = 1001
         IERROR_LOGIN_BOT_LIMIT
@@ -65,25 +53,6 @@ Namespace AW
         IERROR_SYNTAX_NAME_TOO_LONG
         IERROR_SYNTAX_NAME_TOO_SHORT
     End Enum
-
-    ' A console colour; callers assign a System.Drawing.Color to it. Files that import AW reach
-    ' System.Drawing.Color's FromArgb and named colours through this name, so those are passed on.
-    Public Class Color
-        Friend R, G, B As Integer
-
-        Public Shared Function FromArgb(argb As Integer) As System.Drawing.Color
-            Return System.Drawing.Color.FromArgb(argb)
-        End Function
-
-        Public Shared ReadOnly Gray As System.Drawing.Color = System.Drawing.Color.Gray
-        Public Shared ReadOnly Pink As System.Drawing.Color = System.Drawing.Color.Pink
-        Public Shared ReadOnly PaleGreen As System.Drawing.Color = System.Drawing.Color.PaleGreen
-        Public Shared ReadOnly LightSkyBlue As System.Drawing.Color = System.Drawing.Color.LightSkyBlue
-
-        Public Shared Widening Operator CType(c As System.Drawing.Color) As Color
-            Return New Color With {.R = c.R, .G = c.G, .B = c.B}
-        End Operator
-    End Class
 
     Public Class InstanceAttributeException
         Inherits Exception

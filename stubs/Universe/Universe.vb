@@ -346,7 +346,7 @@ Module Universe
                 Case "citizen"
                     Dim found = If(m.ContainsKey("name"), Citizens.FirstOrDefault(Function(z) String.Equals(z.Name, text("name"), StringComparison.OrdinalIgnoreCase)),
                                    Citizens.FirstOrDefault(Function(z) z.Number = num("number")))
-                    If found Is Nothing Then rc = Result.CitizenNotFound : found = New Citizen
+                    If found Is Nothing Then rc = Result.IERROR_NO_CITIZEN : found = New Citizen
                     extra = Wire.Field("CitizenNumber", found.Number) & Wire.Field("CitizenName", found.Name)
                 Case "right"
                     Dim list As String = Nothing
