@@ -224,7 +224,7 @@ Partial Public Class Form1
     ''' Builds the same grouped listing as AdminJumpListAll without the header line. It sends to
     ''' JumpSession, which must hold the requesting session before the worker starts.
     ''' </summary>
-    Private Sub WorkerJumps_DoWorkMet(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles WorkerJumps.DoWork
+    Private Sub WorkerJumps_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles WorkerJumps.DoWork
         Try
             Dim jumpscrap As String = Nothing
             Dim curruser As Integer = 0
@@ -410,7 +410,7 @@ Partial Public Class Form1
     ''' Builds the same reply as AdminBuildRights and sends it to BuildSession, which must be set
     ''' before the worker starts. Errors go to Upd_errorlog rather than WriteLog.
     ''' </summary>
-    Private Sub WorkerBuilds_DoWorkMet(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles WorkerBuilds.DoWork
+    Private Sub WorkerBuilds_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles WorkerBuilds.DoWork
         Try
             Dim msg As String
             Dim found As Boolean

@@ -98,48 +98,48 @@ Partial Public Class Form1
         users_aw.Add(New Object() {str_name, CStr(int_Session), "", CStr(int_Citizen), CStr(int_privilege), CStr(AvZ) & " " & CStr(AvX) & " " & CStr(AvY) & " " & AvYaw.ToString, str_CitizenName, str_color.ToString, b_Eject, bol_mute, str_muted_by, "", "", bol_autopsh, bol_chat, b_PS, ""})
 
         sender.Address(int_Session)
-        Dim str_doubleStar As String = Nothing
+        Dim str_rights As String = Nothing
         Dim bol_eject_user_rights As Boolean = False
         ' Parses as (b_Owner = False) = True, so this branch is taken for everyone but privilege
         ' 1.
         If b_Owner = False = True Then
             If b_DE = True Then
-                str_doubleStar = "Eminent Domain"
+                str_rights = "Eminent Domain"
             End If
             If b_Eject = True Then
-                If str_doubleStar <> Nothing Then
-                    str_doubleStar = str_doubleStar & ", Eject"
+                If str_rights <> Nothing Then
+                    str_rights = str_rights & ", Eject"
                 Else
-                    str_doubleStar = "Eject"
+                    str_rights = "Eject"
                 End If
             Else
                 ' arr_eject holds privilege numbers granted eject by this bot. A match also
                 ' enables the user-list announcement below.
                 For Each i_eject_user In arr_eject
                     If i_eject_user = int_privilege Then
-                        If str_doubleStar <> Nothing Then
-                            str_doubleStar = str_doubleStar & ", Eject"
+                        If str_rights <> Nothing Then
+                            str_rights = str_rights & ", Eject"
                         Else
-                            str_doubleStar = "Eject"
+                            str_rights = "Eject"
                         End If
                         bol_eject_user_rights = True
                     End If
                 Next
             End If
             If b_PS = True Then
-                If str_doubleStar <> Nothing Then
-                    str_doubleStar = str_doubleStar & ", Public Speaker"
+                If str_rights <> Nothing Then
+                    str_rights = str_rights & ", Public Speaker"
                 Else
-                    str_doubleStar = "Public Speaker"
+                    str_rights = "Public Speaker"
                 End If
             End If
         Else
-            str_doubleStar = "AW God!"
+            str_rights = "AW God!"
         End If
         Dim str_says_hi As String = Nothing
-        If str_doubleStar <> Nothing Then
+        If str_rights <> Nothing Then
             ' Chr(34) is a double quote. With prefix "!", the text reads "!help" in quotes.
-            str_says_hi = "Welcome " & str_name & "! For basic bot commands say: " & Chr(34) & str_prefix & "help" & Chr(34) & ".  (You have " & str_doubleStar & " rights in here)"
+            str_says_hi = "Welcome " & str_name & "! For basic bot commands say: " & Chr(34) & str_prefix & "help" & Chr(34) & ".  (You have " & str_rights & " rights in here)"
         Else
             str_says_hi = "Welcome " & str_name & "! For basic bot commands say: " & " " & Chr(34) & str_prefix & "help" & Chr(34)
         End If
@@ -253,23 +253,23 @@ Partial Public Class Form1
             ' Eject rights take precedence. A user with both eject and public speaker rights gets
             ' this list, not the second one.
             If (b_Eject = True Or bol_eject_user_rights = True) And bol_AnnounceEject = True Then
-                Dim str_ibots As String = Nothing
-                Dim str_cits As String = Nothing
+                Dim str_people As String = Nothing
+                Dim str_bots As String = Nothing
                 For Each user_cit In users_aw
                     ' Skips the arriving user, who was already added to users_aw above.
                     If Not user_cit(1) = int_Session Then
-                        Dim str_users As String = user_cit(11)
-                        If str_users <> Nothing Then
+                        Dim str_privilege As String = user_cit(11)
+                        If str_privilege <> Nothing Then
                             If user_cit(0).ToString.StartsWith("[") Then
-                                str_cits = str_cits & user_cit(0) & str_users & user_cit(12) & ", "
+                                str_bots = str_bots & user_cit(0) & str_privilege & user_cit(12) & ", "
                             Else
-                                str_ibots = str_ibots & user_cit(0) & str_users & user_cit(12) & ", "
+                                str_people = str_people & user_cit(0) & str_privilege & user_cit(12) & ", "
                             End If
                         Else
                             If user_cit(0).ToString.StartsWith("[") Then
-                                str_cits = str_cits & user_cit(0) & user_cit(12) & ", "
+                                str_bots = str_bots & user_cit(0) & user_cit(12) & ", "
                             Else
-                                str_ibots = str_ibots & user_cit(0) & user_cit(12) & ", "
+                                str_people = str_people & user_cit(0) & user_cit(12) & ", "
                             End If
                         End If
                     End If
@@ -277,12 +277,12 @@ Partial Public Class Form1
                 ' Names not starting with "[" come first, then "  / " when both kinds are there,
                 ' then the rest. Example: "Ann, " and "[Bot], " join to "Ann,   / [Bot], ".
                 ' Removing the last two characters gives "Ann,   / [Bot]".
-                If str_ibots <> Nothing And str_cits <> Nothing Then str_ibots = str_ibots & "  / "
-                str_ibots = str_ibots & str_cits
+                If str_people <> Nothing And str_bots <> Nothing Then str_people = str_people & "  / "
+                str_people = str_people & str_bots
                 Dim str_users_ar As String = Nothing
-                If str_ibots <> Nothing Then
-                    str_ibots = str_ibots.Remove(str_ibots.Length - 2)
-                    str_users_ar = "Users in the world: " & str_ibots
+                If str_people <> Nothing Then
+                    str_people = str_people.Remove(str_people.Length - 2)
+                    str_users_ar = "Users in the world: " & str_people
                 Else
                     str_users_ar = "No other users in the world!"
                 End If
@@ -375,17 +375,17 @@ Partial Public Class Form1
                             ' pattern regardless of machine locale.
                             Dim str_login As String = d_login.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("sv-SE"))
                             user_arr(2) = str_login
-                            Dim TextWriter As New System.IO.StreamWriter(Application.StartupPath & "\Users.txt", False)
+                            Dim writer As New System.IO.StreamWriter(Application.StartupPath & "\Users.txt", False)
                             For Each user_a In UsersArr
                                 ' Each entry keeps its own stored time; entries with none are
                                 ' written without a bracketed stamp.
                                 If Not user_a(2) = Nothing Then
-                                    TextWriter.WriteLine(user_a(0) & " " & user_a(1) & " [" & user_a(2) & "]")
+                                    writer.WriteLine(user_a(0) & " " & user_a(1) & " [" & user_a(2) & "]")
                                 Else
-                                    TextWriter.WriteLine(user_a(0) & " " & user_a(1))
+                                    writer.WriteLine(user_a(0) & " " & user_a(1))
                                 End If
                             Next
-                            TextWriter.Close()
+                            writer.Close()
                             Exit Sub
                         Else
                             ' The name is unchanged, so nothing is written.
@@ -397,11 +397,11 @@ Partial Public Class Form1
                 If SaveName = False Then
                     ' A new citizen is appended (True = append) as "citizen name [time]". It is
                     ' also added in memory so the next arrival finds it.
-                    Dim TextWriter As New System.IO.StreamWriter(Application.StartupPath & "\Users.txt", True)
+                    Dim writer As New System.IO.StreamWriter(Application.StartupPath & "\Users.txt", True)
                     Dim d_login As Date = TimeVRT()
                     Dim str_login As String = d_login.ToString("G", System.Globalization.CultureInfo.CreateSpecificCulture("sv-SE"))
-                    TextWriter.WriteLine(int_Citizen & " " & str_name & " [" & str_login & "]")
-                    TextWriter.Close()
+                    writer.WriteLine(int_Citizen & " " & str_name & " [" & str_login & "]")
+                    writer.Close()
                     UsersArr.Add(New String() {int_Citizen, str_name, str_login})
                 End If
             End If

@@ -54,8 +54,8 @@ Partial Public Class Form1
             'get the current time
             Dim time As DateTime = TimeVRT()
             'check privileges
-            Dim bolDoor As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldEminentDomainRight)
-            Dim bolLocker As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldEjectRight)
+            Dim bolED As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldEminentDomainRight)
+            Dim bolEject As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldEjectRight)
             Dim bolPS As Boolean = sender.HasWorldRight(PrivNum, AW.Attributes.WorldPublicSpeakerRight)
             Dim bolGod As Boolean = False
             ' Privilege number "1" replaces the whole label with "AW God!".
@@ -71,13 +71,13 @@ Partial Public Class Form1
                     found = True
                 End If
             Next
-            ' Example label: door and PS rights give "ED. PS", which becomes " (ED. PS)" below.
-            ' The locker right and arr_eject membership each add "E", but never both.
+            ' Example label: ED and PS rights give "ED. PS", which becomes " (ED. PS)" below.
+            ' The eject right and arr_eject membership each add "E", but never both.
             If bolGod = False Then
-                If bolDoor = True Then
+                If bolED = True Then
                     strPriv = strPriv + "ED"
                 End If
-                If bolLocker = True Then
+                If bolEject = True Then
                     ' The non-empty check must come before the empty check. In the reverse order,
                     ' the first segment would be added twice, as "E. E".
                     If strPriv <> "" Then

@@ -143,16 +143,16 @@ Partial Public Class Form1
 
     Public Sub AWworld()
 
-        ' CheckConn returns the strings "True" or "False", not a Boolean. txtUniError makes the
+        ' CheckConn returns the strings "True" or "False", not a Boolean. str_UniError makes the
         ' no-connection message log once, until a successful check clears it.
         If CheckConn() = "False" Then
-            If Not txtUniError = "No connection to the Universe!" Then
+            If Not str_UniError = "No connection to the Universe!" Then
                 WriteLog("Error_Log.txt", "AWLogin - No connection to the Universe! Trying to reconnect every 30 seconds.")
-                txtUniError = "No connection to the Universe!"
+                str_UniError = "No connection to the Universe!"
             End If
             Exit Sub
         Else
-            txtUniError = Nothing
+            str_UniError = Nothing
         End If
 
         Dim result As AW.Result
@@ -433,12 +433,12 @@ Partial Public Class Form1
             If IO.File.Exists(Application.StartupPath & "\BuildRights.txt") = False Then
                 Dim bright As String = Nothing
                 Dim listocoords As New ArrayList
-                Dim coordslarray As String()
+                Dim areas As String()
                 ' Split with no separator breaks on single spaces; the empty tokens left by
                 ' repeated spaces are skipped, and each area goes on its own line.
-                coordslarray = Split(greeterAW.Attributes.WorldBuildRight)
+                areas = Split(greeterAW.Attributes.WorldBuildRight)
 
-                For Each coords As String In coordslarray
+                For Each coords As String In areas
                     If coords <> Nothing Then
                         bright = bright & coords & vbCrLf
                     End If
@@ -554,23 +554,23 @@ Partial Public Class Form1
             Dim X As Double
             Dim Y As Double
             Dim Z As Double
-            Dim XZ As Integer
+            Dim Yaw As Integer
             Dim ses As Integer = greeterAW.Attributes.AvatarSession
 
-            For Each sesss In users_aw
+            For Each row In users_aw
 
                 ' Column 1 of each users_aw entry holds the avatar session number.
-                If CDbl(sesss(1)) = ses Then
+                If CDbl(row(1)) = ses Then
                     With sender.Attributes
                         Z = .AvatarZ
                         X = .AvatarX
                         Y = .AvatarY
-                        XZ = .AvatarYaw
+                        Yaw = .AvatarYaw
                     End With
 
                     ' Column 5 keeps the position in the same Z X Y yaw order that CalcCoords
                     ' reads.
-                    sesss(5) = Z & " " & X & " " & Y & " " & XZ.ToString
+                    row(5) = Z & " " & X & " " & Y & " " & Yaw.ToString
 
                     Exit For
                 End If

@@ -19,8 +19,8 @@ Partial Public Class Form1
             If File.Exists(Application.StartupPath & "\Error_Log.txt") Then
                 ' Encoding.Default is the system ANSI code page, so the log must be written in
                 ' that encoding for accented text to come out unchanged.
-                Dim strArray1 As String() = File.ReadAllLines(Application.StartupPath & "\Error_Log.txt", System.Text.Encoding.Default)
-                Dim LinesInLog As Integer = strArray1.Count
+                Dim lines As String() = File.ReadAllLines(Application.StartupPath & "\Error_Log.txt", System.Text.Encoding.Default)
+                Dim LinesInLog As Integer = lines.Count
                 ' A log with fewer than 20 lines reaches a negative index and throws. Lines
                 ' already sent stay sent, and the rest are skipped by this empty Catch. An empty
                 ' log sends only the heading.
@@ -38,102 +38,102 @@ Partial Public Class Form1
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
                     ' Count - 1 is the last line in the file, so output runs from newest to
                     ' oldest.
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 1))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 1))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 2))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 2))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 3))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 3))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 4))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 4))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 5))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 5))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 6))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 6))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 7))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 7))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 8))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 8))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 9))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 9))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 10))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 10))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 11))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 11))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 12))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 12))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 13))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 13))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 14))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 14))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 15))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 15))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 16))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 16))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 17))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 17))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 18))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 18))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 19))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 19))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 20))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 20))
                     greeterAW.ConsoleMessage(session)
                 Catch ex As Exception
 
@@ -154,8 +154,8 @@ Partial Public Class Form1
     Private Sub AdminEject(ByVal session As Integer)
         Try
             If File.Exists(Application.StartupPath & "\Eject_Log.txt") Then
-                Dim strArray1 As String() = File.ReadAllLines(Application.StartupPath & "\Eject_Log.txt", System.Text.Encoding.Default)
-                Dim LinesInLog As Integer = strArray1.Count
+                Dim lines As String() = File.ReadAllLines(Application.StartupPath & "\Eject_Log.txt", System.Text.Encoding.Default)
+                Dim LinesInLog As Integer = lines.Count
                 ' With fewer than 10 lines, the first negative index throws. Lines already sent
                 ' stay sent, and the remaining ones are skipped.
                 Try
@@ -163,52 +163,52 @@ Partial Public Class Form1
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 1))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 1))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 2))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 2))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 3))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 3))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 4))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 4))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 5))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 5))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 6))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 6))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 7))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 7))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 8))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 8))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 9))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 9))
                     greeterAW.ConsoleMessage(session)
                     greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                     greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
                     greeterAW.Attributes.ConsoleColor = Drawing.Color.FromArgb(BotColorInfo)
-                    greeterAW.Attributes.ConsoleMessage = strArray1((LinesInLog - 10))
+                    greeterAW.Attributes.ConsoleMessage = lines((LinesInLog - 10))
                     greeterAW.ConsoleMessage(session)
                 Catch ex As Exception
 

@@ -244,75 +244,75 @@ Partial Public Class Form1
 
     Private Sub chkSavePass_MouseHover(sender As Object, e As EventArgs) Handles chkSavePass.MouseHover
         ' Static: each hover handler makes its tooltip once and reuses it on later hovers.
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Save Password"}
-        RPM.SetToolTip(chkSavePass, "If this is unchecked you need to add the password everytime you start the bot." & vbNewLine & "If it's saved it will encrypt the password before it's saved.")
+        toolTip.SetToolTip(chkSavePass, "If this is unchecked you need to add the password everytime you start the bot." & vbNewLine & "If it's saved it will encrypt the password before it's saved.")
     End Sub
 
     Private Sub Label4_MouseHover(sender As Object, e As EventArgs) Handles Label4.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Prefix"}
-        RPM.SetToolTip(Label4, "This is used so the bot knows that the ""chat"" is a command." & vbNewLine & "It can contain up to 3 characters.")
+        toolTip.SetToolTip(Label4, "This is used so the bot knows that the ""chat"" is a command." & vbNewLine & "It can contain up to 3 characters.")
     End Sub
 
     Private Sub btnBotColor_MouseHover(sender As Object, e As EventArgs) Handles btnBotColor.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on enter/exit messages"}
-        RPM.SetToolTip(btnBotColor, "Click the button to change the color of those messages from the bot")
+        toolTip.SetToolTip(btnBotColor, "Click the button to change the color of those messages from the bot")
     End Sub
 
     Private Sub Label7_MouseHover(sender As Object, e As EventArgs) Handles Label7.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on enter/exit messages"}
-        RPM.SetToolTip(Label7, "Click the button to change the color of those messages from the bot")
+        toolTip.SetToolTip(Label7, "Click the button to change the color of those messages from the bot")
     End Sub
 
     Private Sub Label8_MouseHover(sender As Object, e As EventArgs) Handles Label8.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on other messages"}
-        RPM.SetToolTip(Label8, "Click the button to change the color of all messages (except enter/exit) from the bot")
+        toolTip.SetToolTip(Label8, "Click the button to change the color of all messages (except enter/exit) from the bot")
     End Sub
 
     Private Sub btnBotColorInfo_MouseHover(sender As Object, e As EventArgs) Handles btnBotColorInfo.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Color on other messages"}
-        RPM.SetToolTip(btnBotColorInfo, "Click the button to change the color of all messages (except enter/exit) from the bot")
+        toolTip.SetToolTip(btnBotColorInfo, "Click the button to change the color of all messages (except enter/exit) from the bot")
     End Sub
 
     Private Sub Label6_MouseHover(sender As Object, e As EventArgs) Handles Label6.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Default Color"}
-        RPM.SetToolTip(Label6, "Click the button to change the default chat color of the chat." & vbNewLine & "If a user has not chosen a color, this is the color they will have.")
+        toolTip.SetToolTip(Label6, "Click the button to change the default chat color of the chat." & vbNewLine & "If a user has not chosen a color, this is the color they will have.")
     End Sub
 
     Private Sub chkMute_MouseHover(sender As Object, e As EventArgs) Handles chkMute.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
     .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Mute"}
-        RPM.SetToolTip(chkMute, "Allows users to mute other users." & vbNewLine & vbNewLine & "Please note that this sends all messages individually" & vbNewLine & "instead of one message to all if it's disabled." & vbNewLine & "This means the workload for the bot and the server increases.")
+        toolTip.SetToolTip(chkMute, "Allows users to mute other users." & vbNewLine & vbNewLine & "Please note that this sends all messages individually" & vbNewLine & "instead of one message to all if it's disabled." & vbNewLine & "This means the workload for the bot and the server increases.")
     End Sub
 
     Private Sub chkAllowEject_MouseHover(sender As Object, e As EventArgs) Handles chkAllowEject.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Eject"}
-        RPM.SetToolTip(chkAllowEject, "Allows users with Eject rights to eject through the bot." & vbNewLine & vbNewLine & "To eject you say: [Prefix]Eject [How long the eject will last in minutes] [And the name of the user]")
+        toolTip.SetToolTip(chkAllowEject, "Allows users with Eject rights to eject through the bot." & vbNewLine & vbNewLine & "To eject you say: [Prefix]Eject [How long the eject will last in minutes] [And the name of the user]")
     End Sub
 
     Private Sub chkAnnounceEjectRights_MouseHover(sender As Object, e As EventArgs) Handles chkAnnounceEjectRights.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Announce"}
-        RPM.SetToolTip(chkAnnounceEjectRights, "If enabled it sends a message to everyone with Eject rights" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message include IP#, Cit#, Privs# (with name), Session#," & vbNewLine & "Location and the time in VRT." & vbNewLine & vbNewLine & "Any user with Eject rights can choose to turn these messages off and on.")
+        toolTip.SetToolTip(chkAnnounceEjectRights, "If enabled it sends a message to everyone with Eject rights" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message include IP#, Cit#, Privs# (with name), Session#," & vbNewLine & "Location and the time in VRT." & vbNewLine & vbNewLine & "Any user with Eject rights can choose to turn these messages off and on.")
     End Sub
 
     Private Sub chkAnnouncePSRights_MouseHover(sender As Object, e As EventArgs) Handles chkAnnouncePSRights.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Announce"}
-        RPM.SetToolTip(chkAnnouncePSRights, "If enabled it sends a message to everyone with Public Speaker rights" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message include Cit#, Privs# (with name), Session#," & vbNewLine & "Location and the time in VRT. (Note that the IP# is not shown for those with PS rights)" & vbNewLine & vbNewLine & "Any user with PS rights can choose to turn these messages off and on.")
+        toolTip.SetToolTip(chkAnnouncePSRights, "If enabled it sends a message to everyone with Public Speaker rights" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message include Cit#, Privs# (with name), Session#," & vbNewLine & "Location and the time in VRT. (Note that the IP# is not shown for those with PS rights)" & vbNewLine & vbNewLine & "Any user with PS rights can choose to turn these messages off and on.")
     End Sub
 
     Private Sub chkAnnounceAll_MouseHover(sender As Object, e As EventArgs) Handles chkAnnounceAll.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Announce"}
-        RPM.SetToolTip(chkAnnounceAll, "If enabled it sends a message to everyone in the world" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message only shows the Time unless a user has Eject or Public Speaker rights.")
+        toolTip.SetToolTip(chkAnnounceAll, "If enabled it sends a message to everyone in the world" & vbNewLine & "when someone enter or leaves the world" & vbNewLine & vbNewLine & "The message only shows the Time unless a user has Eject or Public Speaker rights.")
     End Sub
 
     Private Sub chkWhisper_CheckedChanged(sender As Object, e As EventArgs) Handles chkWhisper.CheckedChanged
@@ -332,9 +332,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub CheckBox1_MouseHover(sender As Object, e As EventArgs) Handles CheckBox1.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Global Mute"}
-        RPM.SetToolTip(CheckBox1, "Allows users with Eject rights to mute a user through the bot." & vbNewLine & vbNewLine & "To mute you say: [Prefix] [How long the mute will last in minutes] [And the name of the user]")
+        toolTip.SetToolTip(CheckBox1, "Allows users with Eject rights to mute a user through the bot." & vbNewLine & vbNewLine & "To mute you say: [Prefix] [How long the mute will last in minutes] [And the name of the user]")
     End Sub
 
     Private Sub chkLogEject_CheckedChanged(sender As Object, e As EventArgs) Handles chkLogEject.CheckedChanged
@@ -393,26 +393,26 @@ Partial Public Class Form1
 
             Dim Line As String = Nothing
             Dim CitName As String
-            Dim Line2a As String()
-            Dim Home As String
+            Dim Parts As String()
+            Dim LoginTime As String
 
             Do
                 Line = reader.ReadLine
                 If Not Line Is Nothing Then
-                    Line2a = Split(Line, " ", 2)
+                    Parts = Split(Line, " ", 2)
 
-                    If Line2a(1).Contains("[") = True Then
-                        Dim TestCit As Integer = Line2a(1).IndexOf("[")
-                        Home = Line2a(1).Substring(TestCit)
-                        Home = Home.Replace("[", "")
-                        Home = Home.Replace("]", "")
-                        CitName = Line2a(1).Substring(0, (TestCit - 1))
+                    If Parts(1).Contains("[") = True Then
+                        Dim Bracket As Integer = Parts(1).IndexOf("[")
+                        LoginTime = Parts(1).Substring(Bracket)
+                        LoginTime = LoginTime.Replace("[", "")
+                        LoginTime = LoginTime.Replace("]", "")
+                        CitName = Parts(1).Substring(0, (Bracket - 1))
                     End If
 
-                    If Line2a(1).Contains("[") = True Then
-                        UsersArr.Add({Trim(Line2a(0)), Trim(CitName), Trim(Home)})
+                    If Parts(1).Contains("[") = True Then
+                        UsersArr.Add({Trim(Parts(0)), Trim(CitName), Trim(LoginTime)})
                     Else
-                        UsersArr.Add({Trim(Line2a(0)), Trim(Line2a(1)), Nothing})
+                        UsersArr.Add({Trim(Parts(0)), Trim(Parts(1)), Nothing})
                     End If
 
 
@@ -430,15 +430,15 @@ Partial Public Class Form1
     End Sub
 
     Private Sub btnEditChatFilter_MouseHover(sender As Object, e As EventArgs) Handles btnEditChatFilter.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 100000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 100000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Chat Filter"}
-        RPM.SetToolTip(btnEditChatFilter, "Add all new words on seperate lines!" & vbNewLine & vbNewLine & "To allow a word within words add ""\b"" before and after the word." & vbNewLine & "For example: ""\bass\b"" will allow words like ""assassin"" but not the word ""ass"". ")
+        toolTip.SetToolTip(btnEditChatFilter, "Add all new words on seperate lines!" & vbNewLine & vbNewLine & "To allow a word within words add ""\b"" before and after the word." & vbNewLine & "For example: ""\bass\b"" will allow words like ""assassin"" but not the word ""ass"". ")
     End Sub
 
     Private Sub btnLoadChatfilter_MouseHover(sender As Object, e As EventArgs) Handles btnLoadChatfilter.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Reload Chat Filter"}
-        RPM.SetToolTip(btnLoadChatfilter, "Click this after you have edited the Chat Filter file." & vbNewLine & "This will load the changed words into the bot")
+        toolTip.SetToolTip(btnLoadChatfilter, "Click this after you have edited the Chat Filter file." & vbNewLine & "This will load the changed words into the bot")
     End Sub
 
     Private Sub chkChatFilter_CheckedChanged(sender As Object, e As EventArgs) Handles chkChatFilter.CheckedChanged
@@ -450,9 +450,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Label9_MouseHover(sender As Object, e As EventArgs) Handles Label9.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Admins"}
-        RPM.SetToolTip(Label9, "Added citizens here will allow them to do some special commands to the bot. " & vbNewLine & "Like restart the bot for example." & vbNewLine & "(Please note...This is working through citizen numbers...not through privs)" & vbNewLine & vbNewLine & "(Add each citizen # on a new line!)")
+        toolTip.SetToolTip(Label9, "Added citizens here will allow them to do some special commands to the bot. " & vbNewLine & "Like restart the bot for example." & vbNewLine & "(Please note...This is working through citizen numbers...not through privs)" & vbNewLine & vbNewLine & "(Add each citizen # on a new line!)")
     End Sub
 
     Private Sub Reboot(citizen As Integer)
@@ -500,9 +500,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Button3_MouseHover(sender As Object, e As EventArgs) Handles Button3.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
 .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Reload Admins"}
-        RPM.SetToolTip(btnAdmins, "Whenever cit# is added or removed from the list" & vbNewLine & "then click on this button so the bot gets the changes.")
+        toolTip.SetToolTip(btnAdmins, "Whenever cit# is added or removed from the list" & vbNewLine & "then click on this button so the bot gets the changes.")
     End Sub
 
     Private Sub btnAdmins_Click(sender As Object, e As EventArgs) Handles btnAdmins.Click
@@ -588,9 +588,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub Label10_MouseHover(sender As Object, e As EventArgs) Handles Label10.MouseHover
-        Static RPM As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
+        Static toolTip As New System.Windows.Forms.ToolTip With {.AutoPopDelay = 10000, .InitialDelay = 500, _
         .ReshowDelay = 50, .ShowAlways = True, .IsBalloon = True, .ToolTipIcon = ToolTipIcon.Info, .ToolTipTitle = "Max Points"}
-        RPM.SetToolTip(Label10, "This will limit how many jump points a user can have." & vbNewLine & "(Note that the bot host can add as many as he/she wants by editing the JumpPoints.ini file)")
+        toolTip.SetToolTip(Label10, "This will limit how many jump points a user can have." & vbNewLine & "(Note that the bot host can add as many as he/she wants by editing the JumpPoints.ini file)")
     End Sub
 
     Private Sub txtLocalChat_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtLocalChat.KeyPress

@@ -290,9 +290,9 @@ Partial Public Class Form1
                 ' mismatch sets bot_owner to Nothing, but any exception leaves it unchanged.
                 arr_whoowns = Strings.Split(MySettings.GetSetting("Settings/Ow", ""), "-")
 
-                Dim ownType As String = RijndaelCrypt.Decrypt(arr_whoowns(0), passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
+                Dim ownCitNum As String = RijndaelCrypt.Decrypt(arr_whoowns(0), passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
 
-                If ownType = user Then
+                If ownCitNum = user Then
                     Dim strDec2 As String = RijndaelCrypt.Decrypt(arr_whoowns(1), passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
                     bot_owner = strDec2
                 Else
@@ -440,11 +440,11 @@ Partial Public Class Form1
             Dim index As Integer = lines.GetLength(0) - 1
             Dim w As Integer
 
-            Dim lelist2 As New ArrayList
+            Dim lastLines As New ArrayList
 
             Do While Not (w = 100 Or index = -1)
 
-                lelist2.Add(lines.GetValue(index))
+                lastLines.Add(lines.GetValue(index))
                 index = index - 1
                 w = w + 1
 
@@ -452,20 +452,20 @@ Partial Public Class Form1
             Loop
 
 
-            For Each draw As Object In lelist2
+            For Each line As Object In lastLines
                 If bolAdvancedMode = True Then
                     With rtfLog
                         ' Moving the caret to the end first makes SelectedText append rather than
                         ' replace. The second move keeps the caret after the new text.
                         .SelectionStart = Len(rtfLog.Text)
-                        .SelectedText = draw & vbNewLine
+                        .SelectedText = line & vbNewLine
                         .SelectionStart = Len(rtfLog.Text)
 
                     End With
                 Else
                     With txtLog
                         .SelectionStart = Len(txtLog.Text)
-                        .SelectedText = draw & vbNewLine
+                        .SelectedText = line & vbNewLine
                     End With
                 End If
             Next

@@ -258,7 +258,7 @@ Partial Public Class Form1
 
                     For Each m As String In sMusic
                         If Val(m) = objectid Then
-                            ' Music signs get the signtext field built in PrintDocument; DJ signs
+                            ' Music signs get the signtext field built in ReadStatusPage; DJ signs
                             ' get CurrentDJ.
                             ChangeObject(objectid, x, z, y, yaw, tilt, roll, model, action, signtext)
                             Exit Sub
@@ -463,10 +463,10 @@ Partial Public Class Form1
 
     Sub ChangeSigns()
         Try
-            ' Navigate returns before the page loads, and the text is read in PrintDocument once
+            ' Navigate returns before the page loads, and the text is read in ReadStatusPage once
             ' DocumentCompleted fires. This Catch only sees errors raised while starting the load.
             Dim wb As New WebBrowser
-            AddHandler wb.DocumentCompleted, AddressOf PrintDocument
+            AddHandler wb.DocumentCompleted, AddressOf ReadStatusPage
             wb.Navigate(txtShoutCast.Text)
         Catch
             chkSHOUTenable.Checked = False
@@ -478,7 +478,7 @@ Partial Public Class Form1
     ''' Turns the loaded status page into sign text, and updates the song signs only when the title
     ''' or song has changed.
     ''' </summary>
-    Private Sub PrintDocument(ByVal sender As Object, ByVal e As WebBrowserDocumentCompletedEventArgs)
+    Private Sub ReadStatusPage(ByVal sender As Object, ByVal e As WebBrowserDocumentCompletedEventArgs)
         Dim wb As WebBrowser = DirectCast(sender, WebBrowser)
         Dim client As New WebClient()
         Dim BodyText As String = wb.Document.Body.InnerText.ToString 'Gets InnerText from WebBrowser's Document
@@ -658,7 +658,7 @@ Partial Public Class Form1
         Dim Streamtitle As String
         Dim tocheck As String = "Stream Title:"
         If chkSHOUTdj.Checked Then
-            ' This reads the page text that PrintDocument last saved, so the DJ title is only as
+            ' This reads the page text that ReadStatusPage last saved, so the DJ title is only as
             ' fresh as the last status page fetched.
             Dim allLines() As String = System.IO.File.ReadAllLines(Application.StartupPath & "\BodyText.txt")
             For Each Innertext As String In allLines

@@ -26,12 +26,12 @@ Partial Public Class Form1
 
 #Region " Users info v4 "
 
-    Private Sub UserInfo(ByVal WhisperName As String, ByVal session As Integer, ByVal EJECT As Boolean, ByVal PS As Boolean)
+    Private Sub UserInfo(ByVal UserName As String, ByVal session As Integer, ByVal EJECT As Boolean, ByVal PS As Boolean)
 
         Try
 
-            Dim _username As String = WhisperName, num As Integer, I_P As String, default_citizen_nr As Integer, citizen_type As Integer, _country As String,
-                _data As String, whisper As String, _info As String
+            Dim _username As String = UserName, _session As Integer, _ip As String, _citizen As Integer, _privilege As Integer, _location As String,
+                _geodata As String, _privname As String, _info As String
 
             ' Any exception while scanning the list or sending the first message is reported as
             ' "No such user near the bot". This includes an entry with too few items or a
@@ -47,12 +47,12 @@ Partial Public Class Form1
                         If UserAW(0).ToLower = Trim(_username).ToLower Then
 
                             _username = UserAW(0)
-                            num = UserAW(1)
-                            I_P = UserAW(2)
-                            default_citizen_nr = UserAW(3)
-                            citizen_type = UserAW(4)
-                            _country = CalcCoords(UserAW(5))
-                            _data = UserAW(16)
+                            _session = UserAW(1)
+                            _ip = UserAW(2)
+                            _citizen = UserAW(3)
+                            _privilege = UserAW(4)
+                            _location = CalcCoords(UserAW(5))
+                            _geodata = UserAW(16)
                             Exit For
 
                         End If
@@ -98,7 +98,7 @@ Partial Public Class Form1
 
             ' Comparing with Nothing also matches an empty string, so an entry with a blank
             ' address is treated as not found.
-            If I_P = Nothing Then
+            If _ip = Nothing Then
 
                 greeterAW.Attributes.ConsoleBold = bol_BoldBotInfo
                 greeterAW.Attributes.ConsoleItalics = bol_ItalicBotInfo
@@ -120,11 +120,11 @@ Partial Public Class Form1
 
             ' The privilege name is looked up only when the privilege number differs from the
             ' citizen number and is not 0.
-            If default_citizen_nr <> citizen_type Then
+            If _citizen <> _privilege Then
 
-                If citizen_type <> 0 Then
+                If _privilege <> 0 Then
                     Dim citizenName2 As String
-                    Dim rightRes As Result = greeterAW.CitizenAttributesByNumber(citizen_type)
+                    Dim rightRes As Result = greeterAW.CitizenAttributesByNumber(_privilege)
 
                     ' On success the name is read from Attributes.CitizenName.
                     If rightRes = Result.Success Then
@@ -135,7 +135,7 @@ Partial Public Class Form1
                         ' empty and the text shows " ()".
                         If rightRes = Result.InsufficientPrivilege AndAlso chkNameDB.Checked Then
                             For Each UserAW In UsersArr
-                                If (UserAW(0) = citizen_type) Then
+                                If (UserAW(0) = _privilege) Then
                                     citizenName2 = UserAW(1)
                                     Exit For
                                 End If
@@ -143,16 +143,16 @@ Partial Public Class Form1
                         End If
                     End If
 
-                    whisper = " (" & citizenName2 & ")"
+                    _privname = " (" & citizenName2 & ")"
                 End If
             End If
 
             Dim _worldname As String = greeterAW.Attributes.WorldName
             ' The field indices here must match the join order in GeoLocation. A failed lookup
             ' stored 15 empty fields, so the info goes out without a place.
-            Dim _countrysplit() As String = _data.Split("|")
-            Dim _country1 As String = _countrysplit(1)
-            Dim _country2 As String = _countrysplit(0)
+            Dim _countrysplit() As String = _geodata.Split("|")
+            Dim _countrycode As String = _countrysplit(1)
+            Dim _countryname As String = _countrysplit(0)
             Dim _regioncode As String = _countrysplit(2)
             Dim _city As String = _countrysplit(3)
             Dim _hostname As String = _countrysplit(4)
@@ -166,69 +166,69 @@ Partial Public Class Form1
             Dim _capital As String = _countrysplit(12)
             Dim _callingcode As String = _countrysplit(13)
             Dim _iseurope As String = _countrysplit(14)
-            Dim _dataloc2 As String = "Continent:" & vbTab & _continentname & vbNewLine & "Country:" & vbTab & _country2 & " ," & _country1 & vbNewLine & "Region:" & vbTab & _regioncode & " (" & _regionname & ")" & vbNewLine & "City:" & vbTab & _city & vbNewLine & "Zip:" & vbTab
+            Dim _dataloc2 As String = "Continent:" & vbTab & _continentname & vbNewLine & "Country:" & vbTab & _countryname & " ," & _countrycode & vbNewLine & "Region:" & vbTab & _regioncode & " (" & _regionname & ")" & vbNewLine & "City:" & vbTab & _city & vbNewLine & "Zip:" & vbTab
 
             Dim time_v As Date = TimeVRT()
 
             ' A right counts if either the citizen number or the privilege number holds it.
-            Dim HasEDRight1 As Boolean = greeterAW.HasWorldRight(default_citizen_nr, Attributes.WorldEminentDomainRight)
-            Dim HasEDRight2 As Boolean = greeterAW.HasWorldRight(citizen_type, Attributes.WorldEminentDomainRight)
-            Dim HasERight1 As Boolean = greeterAW.HasWorldRight(default_citizen_nr, Attributes.WorldEjectRight)
-            Dim HasERight2 As Boolean = greeterAW.HasWorldRight(citizen_type, Attributes.WorldEjectRight)
-            Dim HasPSRight1 As Boolean = greeterAW.HasWorldRight(default_citizen_nr, Attributes.WorldPublicSpeakerRight)
-            Dim HasPSRight2 As Boolean = greeterAW.HasWorldRight(citizen_type, Attributes.WorldPublicSpeakerRight)
+            Dim HasEDRight1 As Boolean = greeterAW.HasWorldRight(_citizen, Attributes.WorldEminentDomainRight)
+            Dim HasEDRight2 As Boolean = greeterAW.HasWorldRight(_privilege, Attributes.WorldEminentDomainRight)
+            Dim HasERight1 As Boolean = greeterAW.HasWorldRight(_citizen, Attributes.WorldEjectRight)
+            Dim HasERight2 As Boolean = greeterAW.HasWorldRight(_privilege, Attributes.WorldEjectRight)
+            Dim HasPSRight1 As Boolean = greeterAW.HasWorldRight(_citizen, Attributes.WorldPublicSpeakerRight)
+            Dim HasPSRight2 As Boolean = greeterAW.HasWorldRight(_privilege, Attributes.WorldPublicSpeakerRight)
 
-            Dim bol As String = Nothing
+            Dim _rights As String = Nothing
 
             If HasEDRight1 = True Or HasEDRight2 = True Then
-                bol &= "ED"
+                _rights &= "ED"
             End If
 
             If HasERight1 = True Or HasERight2 = True Then
 
                 ' Nothing compares equal to "" here, so the first right added gets no leading
                 ' comma. For example, ED and PS give " Rights: ED, PS".
-                If bol <> "" Then
-                    bol &= ", E"
+                If _rights <> "" Then
+                    _rights &= ", E"
                 End If
 
-                If bol = "" Then
-                    bol &= "E"
+                If _rights = "" Then
+                    _rights &= "E"
                 End If
 
             End If
 
             If HasPSRight1 = True Or HasPSRight2 = True Then
 
-                If bol <> "" Then
-                    bol &= ", PS"
+                If _rights <> "" Then
+                    _rights &= ", PS"
                 End If
 
-                If bol = "" Then
-                    bol &= "PS"
+                If _rights = "" Then
+                    _rights &= "PS"
                 End If
 
             End If
 
-            If bol <> "" Then
-                bol = " Rights: " & bol
+            If _rights <> "" Then
+                _rights = " Rights: " & _rights
             End If
 
             ' Only the EJECT branch includes the IP address. If neither flag is set, _info stays
             ' Nothing and only the prefix is sent.
             If EJECT = True Then
 
-                If default_citizen_nr <> citizen_type Then
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", Privs: " & citizen_type & whisper & ", " & bol & ", Session: " & num & ", IP: " & I_P & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                If _citizen <> _privilege Then
+                    _info = "Name: " & _username & ", Citizen #: " & _citizen & ", Privs: " & _privilege & _privname & ", " & _rights & ", Session: " & _session & ", IP: " & _ip & ", Country: " & _countryname & " (" & _countrycode & "), Location: " & _worldname & " " & _location & ", Query Time: " & time_v & " VRT"
                 Else
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", " & bol & ", Session: " & num & ", IP: " & I_P & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                    _info = "Name: " & _username & ", Citizen #: " & _citizen & ", " & _rights & ", Session: " & _session & ", IP: " & _ip & ", Country: " & _countryname & " (" & _countrycode & "), Location: " & _worldname & " " & _location & ", Query Time: " & time_v & " VRT"
                 End If
 
             ElseIf PS = True Then
-                If default_citizen_nr <> citizen_type Then
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", Privs: " & citizen_type & whisper & ", " & bol & ", Session: " & num & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                If _citizen <> _privilege Then
+                    _info = "Name: " & _username & ", Citizen #: " & _citizen & ", Privs: " & _privilege & _privname & ", " & _rights & ", Session: " & _session & ", Country: " & _countryname & " (" & _countrycode & "), Location: " & _worldname & " " & _location & ", Query Time: " & time_v & " VRT"
                 Else
-                    _info = "Name: " & _username & ", Citizen #: " & default_citizen_nr & ", " & bol & ", Session: " & num & ", Country: " & _country2 & " (" & _country1 & "), Location: " & _worldname & " " & _country & ", Query Time: " & time_v & " VRT"
+                    _info = "Name: " & _username & ", Citizen #: " & _citizen & ", " & _rights & ", Session: " & _session & ", Country: " & _countryname & " (" & _countrycode & "), Location: " & _worldname & " " & _location & ", Query Time: " & time_v & " VRT"
                 End If
             End If
 

@@ -15,7 +15,7 @@ Partial Public Class Form1
     Public bot_owner As String
     Public user As Integer
     Dim str_users As String
-    Dim txtUniError As String
+    Dim str_UniError As String
     Dim bol_GeoIP As Boolean
     Dim bolAdvancedMode As Boolean
     ''' <summary>

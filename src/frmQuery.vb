@@ -4,8 +4,8 @@ Imports System.ComponentModel
 Imports AW
 Friend Class frmQuery
 
-    Private int_z As String
-    Private int_x As String
+    Private str_z As String
+    Private str_x As String
     Private sequence As Integer(,)
     Private object_count As Integer
     Private object_countSearch As Integer
@@ -24,15 +24,15 @@ Friend Class frmQuery
         EnableControls()
     End Sub
 
-    Private WithEvents TestWorkerQuery As BackgroundWorker
+    Private WithEvents WorkerQuery As BackgroundWorker
 
-    Private Delegate Sub delCreateNewFormQuery()
+    Private Delegate Sub delRunQuery()
     ''' <summary>
     ''' Runs one whole query: it reads the coordinates, logs a bot in, enters the world, polls the
     ''' sectors and reports counts in lblStatus. It is invoked onto the UI thread, so the grid and
     ''' labels are touched directly and Application.DoEvents keeps the form responsive.
     ''' </summary>
-    Private Sub CreateNewFormQuery()
+    Private Sub RunQuery()
         Dim newform As New Form
         Dim text1 As New TextBox
 
@@ -54,8 +54,8 @@ Friend Class frmQuery
         If (txtCoords.Text = Nothing) Then
             ' In VB an empty string equals Nothing, so a blank box lands here and the query
             ' centres on the sectors of coordinate 0.
-            int_z = "0"
-            int_x = "0"
+            str_z = "0"
+            str_x = "0"
             check = True
         Else
             check = Coords()
@@ -128,10 +128,10 @@ Friend Class frmQuery
             ReDim sequence(4, 4)
         End If
 
-        ' int_x and int_z hold the parsed coordinates as text. The sectors derived here are the
+        ' str_x and str_z hold the parsed coordinates as text. The sectors derived here are the
         ' centre that the cell handlers measure offsets from.
-        query_x = Utility.SectorFromCell(Trim(int_x))
-        query_z = Utility.SectorFromCell(Trim(int_z))
+        query_x = Utility.SectorFromCell(Trim(str_x))
+        query_z = Utility.SectorFromCell(Trim(str_z))
 
         ' object_count counts every object received, and object_countSearch counts only those
         ' passing the filters.
@@ -188,10 +188,10 @@ Friend Class frmQuery
         EnableControls()
     End Sub
 
-    Private Sub TestWorkerQuery_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles TestWorkerQuery.DoWork
+    Private Sub WorkerQuery_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles WorkerQuery.DoWork
         ' Invoke runs the query on the UI thread, because the SDK event handlers write straight
         ' into dg and lblStatus.
-        Dim t2 As New delCreateNewFormQuery(AddressOf CreateNewFormQuery)
+        Dim t2 As New delRunQuery(AddressOf RunQuery)
         Me.Invoke(t2)
     End Sub
 
@@ -206,7 +206,7 @@ Friend Class frmQuery
             Dim _x As String = ConvertX(.GetInt(Attributes.ObjectX))
             Dim _z As String = ConvertZ(.GetInt(Attributes.ObjectZ))
             Dim _y As String = ConvertY(.GetInt(Attributes.ObjectY))
-            Dim _scaling = .GetInt(Attributes.ObjectId)
+            Dim _id = .GetInt(Attributes.ObjectId)
             Dim _builder_id = .GetInt(Attributes.ObjectOwner)
             Dim _action = .GetString(Attributes.ObjectAction)
             Dim _built As String = TimeVRT(.GetInt(Attributes.ObjectBuildTimestamp))
@@ -230,7 +230,7 @@ Friend Class frmQuery
 
                 object_countSearch += 1
                 ' Write results only if searched
-                dg.Rows.Add(_x_y_z, _model & " ", _desc & " ", _action & " ", _builder_id, _built & " ", _scaling & " ")
+                dg.Rows.Add(_x_y_z, _model & " ", _desc & " ", _action & " ", _builder_id, _built & " ", _id & " ")
 
                 If _type = 3 Then
                     ' AllowUserToAddRows is False, so the last row is the one just added.
@@ -337,10 +337,10 @@ Friend Class frmQuery
         Application.DoEvents()
         dg.Rows.Clear()
 
-        TestWorkerQuery = New BackgroundWorker()
-        TestWorkerQuery.WorkerReportsProgress = True
-        TestWorkerQuery.WorkerSupportsCancellation = True
-        TestWorkerQuery.RunWorkerAsync()
+        WorkerQuery = New BackgroundWorker()
+        WorkerQuery.WorkerReportsProgress = True
+        WorkerQuery.WorkerSupportsCancellation = True
+        WorkerQuery.RunWorkerAsync()
 
     End Sub
 
@@ -355,7 +355,7 @@ Friend Class frmQuery
 
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmQuery_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Icon = My.Resources._char
 
         txtWorld.Text = Form1.greeterAW.Attributes.WorldName
@@ -398,17 +398,17 @@ Friend Class frmQuery
     End Function
 
     Private Sub txtOwner_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOwner.TextChanged
-        Dim int_Result As Double = 0
+        Dim dbl_Result As Double = 0
         ' Any text that is not a number clears the box. Typing a lone "-" therefore clears it too,
         ' and the owner filter is always empty or numeric.
-        If Double.TryParse(txtOwner.Text, int_Result) = False Then
+        If Double.TryParse(txtOwner.Text, dbl_Result) = False Then
             txtOwner.Text = ""
         End If
 
     End Sub
     ''' <summary>
     ''' Expects "Z X" separated by one space, with Z holding N or S and X holding W or E. On success
-    ''' it returns 1. For example, "100.50n 100w" sets int_z to "100.5" and int_x to "100", and "2s
+    ''' it returns 1. For example, "100.50n 100w" sets str_z to "100.5" and str_x to "100", and "2s
     ''' 3,5e" sets "-2" and "-3.5". Val stops at the first letter, so the direction suffix needs no
     ''' removal.
     ''' </summary>
@@ -462,7 +462,7 @@ Friend Class frmQuery
                         Dim result As Double = Val(replace2)
 
 
-                        int_z = result
+                        str_z = result
 
                     ElseIf x(0).Contains("S") Then
 
@@ -474,7 +474,7 @@ Friend Class frmQuery
                         Dim result As Double = Val(replace2)
                         result = result * -1
 
-                        int_z = result
+                        str_z = result
                     End If
 
 
@@ -489,7 +489,7 @@ Friend Class frmQuery
                         Dim result As Double = Val(replace2)
 
 
-                        int_x = result
+                        str_x = result
 
                     ElseIf x(1).Contains("E") Then
 
@@ -500,7 +500,7 @@ Friend Class frmQuery
                         replace2 = ReplaceCharacters(x(1), ",", ".")
                         Dim result As Double = Val(replace2)
                         result = result * -1
-                        int_x = result
+                        str_x = result
                     End If
 
 
@@ -550,7 +550,7 @@ Friend Class frmQuery
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
     End Sub
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
+    Private Sub btnStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStop.Click
         ' This only raises the flag. The loop stops after the current Query call returns.
         queryStop = True
     End Sub
