@@ -27,8 +27,6 @@ Partial Public Class Form1
                 Else
                     If bol_Tab = True Then
                         msg = vbTab & msg
-                    Else
-                        msg = msg
                     End If
                 End If
                 greeterAW.Attributes.ConsoleMessage = msg

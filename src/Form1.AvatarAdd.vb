@@ -100,9 +100,8 @@ Partial Public Class Form1
         sender.Address(int_Session)
         Dim str_rights As String = Nothing
         Dim bol_eject_user_rights As Boolean = False
-        ' Parses as (b_Owner = False) = True, so this branch is taken for everyone but privilege
-        ' 1.
-        If b_Owner = False = True Then
+        ' This branch is taken for everyone but privilege 1.
+        If b_Owner = False Then
             If b_DE = True Then
                 str_rights = "Eminent Domain"
             End If
@@ -409,16 +408,15 @@ Partial Public Class Form1
             ' user is the owner's citizen number. The owner's current name is stored each time it
             ' differs from the last one recorded.
             If int_Citizen = user Then
-                ' Parses as (bot_owner = Nothing) = True. In VB this is also true for an empty
-                ' string.
-                If bot_owner = Nothing = True Or bot_owner <> str_name Then
+                ' In VB, = Nothing is also true for an empty string.
+                If bot_owner = Nothing Or bot_owner <> str_name Then
                     bot_owner = str_name
                     Dim xmlSettings As New Settings
                     Dim encryptbotow As String = RijndaelCrypt.Encrypt(Trim(bot_owner), passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
                     Dim encryptbotcitnum As String = RijndaelCrypt.Encrypt(Trim(user), passPhrase, saltValue, hashAlgorithm, passwordIterations, initVector, keySize)
                     ' Stored as "<encrypted number>-<encrypted name>". Both parts use the same
                     ' crypto parameters.
-                    xmlSettings.PutSetting("Settings/Ow", encryptbotcitnum.ToString & "-" & encryptbotow)
+                    xmlSettings.PutSetting("Settings/Ow", encryptbotcitnum & "-" & encryptbotow)
                 End If
             End If
 

@@ -45,7 +45,7 @@ Partial Public Class Form1
                     ' was cleared above.
                     If IP <> Nothing Then
                         GeoString = GeoLocation(IP)
-                        objects(2) = IP.ToString
+                        objects(2) = IP
                         objects(16) = GeoString
                     End If
                     Exit For

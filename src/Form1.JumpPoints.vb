@@ -94,7 +94,7 @@ Partial Public Class Form1
                                 Dim co As String = CalcCoords(user(5))
                                 ' Each point is a string array of {creator citizen number, name,
                                 ' coordinate text}. The other commands read these indexes.
-                                arr_JumpPoints.Add({citizen.ToString, PointName.ToString, co.ToString})
+                                arr_JumpPoints.Add({citizen.ToString, PointName, co})
                                 Dim iniFile As INI = New INI(Application.StartupPath & "\JumpPoints.ini")
                                 ' The INI file is written after the in-memory list, with the
                                 ' citizen number as section, the point name as key and the

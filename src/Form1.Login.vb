@@ -416,9 +416,6 @@ Partial Public Class Form1
 
                 End If
 
-            Else
-                If greeterAW.Attributes.WorldDisableChat = True Then
-                End If
             End If
 
 
@@ -432,7 +429,6 @@ Partial Public Class Form1
             ' loaded into txtBuildRights here.
             If IO.File.Exists(Application.StartupPath & "\BuildRights.txt") = False Then
                 Dim bright As String = Nothing
-                Dim listocoords As New ArrayList
                 Dim areas As String()
                 ' Split with no separator breaks on single spaces; the empty tokens left by
                 ' repeated spaces are skipped, and each area goes on its own line.
@@ -507,11 +503,7 @@ Partial Public Class Form1
 
         Catch err As Net.Sockets.SocketException
             p.Close()
-            If (err.ErrorCode = 10061) Then
-                Return "False"
-            Else
-                Return "False"
-            End If
+            Return "False"
         End Try
     End Function
 
@@ -540,7 +532,6 @@ Partial Public Class Form1
         users_aw.Clear()
         TimeVRT()
 
-        Dim DisconnectReason = sender.Attributes.DisconnectReason
         WriteLog("Error_Log.txt", "World Disconnect - Lost connection to the world....")
 
     End Sub

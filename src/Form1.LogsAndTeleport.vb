@@ -250,23 +250,19 @@ Partial Public Class Form1
                         ' empty second field ends the method with no teleport and no message.
                         If item(1) = Nothing Then Exit Sub
                         If (item(0).Contains("N") Or item(0).Contains("n")) Then
-                            Replace(item(0), "N", "")
                             ' Val reads digits only up to the first character it cannot use, so a
                             ' trailing letter does not change the number. "12n" gives Z = 12000. A
                             ' field with neither N nor S leaves Z at 0.
                             tele_Z = Val(Replace(item(0), "n", "")) * 1000
                         ElseIf (item(0).Contains("S") Or item(0).Contains("s")) Then
-                            Replace(item(0), "S", "")
                             ' South is negative, so "3.5s" gives Z = -3500.
                             tele_Z = Val(Replace(item(0), "s", "")) * -1 * 1000
                         End If
                         If (item(1).Contains("W") Or item(1).Contains("w")) Then
-                            Replace(item(1), "W", "")
                             ' West is positive and east is negative, so "34w" gives X = 34000 and
                             ' "34e" gives X = -34000.
                             tele_X = Val(Replace(item(1), "w", "")) * 1000
                         ElseIf (item(1).Contains("E") Or item(1).Contains("e")) Then
-                            Replace(item(1), "E", "")
                             tele_X = Val(Replace(item(1), "e", "")) * -1 * 1000
                         End If
                         ' Altitude is scaled the same way, so "0.5a" gives Y = 500.

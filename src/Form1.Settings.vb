@@ -324,19 +324,10 @@ Partial Public Class Form1
         Try
             If chkRestoreChat.Checked = True Then
 
-                Dim res As AW.Result
-
                 ' Clearing WorldDisableChat changes only the local attribute. It has no effect on
                 ' the world until WorldAttributesChange sends it.
                 greeterAW.Attributes.WorldDisableChat = False
-                res = greeterAW.WorldAttributesChange()
-                If res = Result.Success Then
-
-                ElseIf res = Result.IERROR_UNV_NOT_INITIALIZED Then
-
-                ElseIf res = Result.IERROR_UNV_NO_INSTANCE Then
-
-                End If
+                greeterAW.WorldAttributesChange()
             End If
 
         Catch ex As Exception

@@ -480,7 +480,6 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub ReadStatusPage(ByVal sender As Object, ByVal e As WebBrowserDocumentCompletedEventArgs)
         Dim wb As WebBrowser = DirectCast(sender, WebBrowser)
-        Dim client As New WebClient()
         Dim BodyText As String = wb.Document.Body.InnerText.ToString 'Gets InnerText from WebBrowser's Document
         ' A new browser is created on each ChangeSigns call, so it is disposed as soon as its text
         ' has been taken.

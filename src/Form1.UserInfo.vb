@@ -153,20 +153,6 @@ Partial Public Class Form1
             Dim _countrysplit() As String = _geodata.Split("|")
             Dim _countrycode As String = _countrysplit(1)
             Dim _countryname As String = _countrysplit(0)
-            Dim _regioncode As String = _countrysplit(2)
-            Dim _city As String = _countrysplit(3)
-            Dim _hostname As String = _countrysplit(4)
-            Dim _type As String = _countrysplit(5)
-            Dim _continentcode As String = _countrysplit(6)
-            Dim _continentname As String = _countrysplit(7)
-            Dim _regionname As String = _countrysplit(8)
-            Dim _zip As String = _countrysplit(9)
-            Dim _latitude As String = _countrysplit(10)
-            Dim _longitude As String = _countrysplit(11)
-            Dim _capital As String = _countrysplit(12)
-            Dim _callingcode As String = _countrysplit(13)
-            Dim _iseurope As String = _countrysplit(14)
-            Dim _dataloc2 As String = "Continent:" & vbTab & _continentname & vbNewLine & "Country:" & vbTab & _countryname & " ," & _countrycode & vbNewLine & "Region:" & vbTab & _regioncode & " (" & _regionname & ")" & vbNewLine & "City:" & vbTab & _city & vbNewLine & "Zip:" & vbTab
 
             Dim time_v As Date = TimeVRT()
 

@@ -200,7 +200,6 @@ Friend Class frmQuery
         With sender
             object_count += 1
             Dim _type = .GetInt(Attributes.ObjectType)
-            Dim _user = .GetString(Attributes.ObjectType)
             Dim _model = .GetString(Attributes.ObjectModel)
             Dim _desc = .GetString(Attributes.ObjectDescription)
             Dim _x As String = ConvertX(.GetInt(Attributes.ObjectX))
@@ -349,8 +348,6 @@ Friend Class frmQuery
     End Sub
 
     Private Sub frmQuery_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        Dim ini As New INI(Application.StartupPath & "\settings.ini")
-
         dg.Dispose()
 
     End Sub
@@ -389,12 +386,11 @@ Friend Class frmQuery
         btnStop.Visible = True
     End Sub
     Private Function TimeVRT(ByVal TimeStamp As Integer)
-        'Param: creation - time int reported by AW.Instance 
+        'Param: TimeStamp - time int reported by AW.Instance 
         Dim time As New System.DateTime(1969, 12, 31, 22, 0, 0)
-        Dim creation As Integer = TimeStamp
 
         'This adds the date from the above. 
-        Return time.AddSeconds(creation)
+        Return time.AddSeconds(TimeStamp)
     End Function
 
     Private Sub txtOwner_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtOwner.TextChanged
