@@ -561,12 +561,12 @@ Partial Public Class Form1
                     ' "12 - Artist - Song" gives "Artist:" on one line and "Song" in quotes on the
                     ' next; "12 - Song" is shown as "12:" and "Song".
                     If IsNumeric(Trim(sSong(0))) = True And sSong.Length > 2 Then
-                        Dim fNumb As String = Trim(sSong(1))
-                        Dim sArtist As String = Trim(sSong(2))
+                        Dim fArt As String = Trim(sSong(1))
+                        Dim fSng As String = Trim(sSong(2))
                         ' signtext goes onto the sign and breaks after the colon; signtitle is the
                         ' one-line form shown in lblMusic.
-                        signtext = fNumb & ":" & vbNewLine & Chr(34) & sArtist
-                        signtitle = fNumb & ": " & Chr(34) & sArtist
+                        signtext = fArt & ":" & vbNewLine & Chr(34) & fSng
+                        signtitle = fArt & ": " & Chr(34) & fSng
                         For i = 3 To sSong.Length - 1
                             signtext = signtext & "-" & sSong(i)
                             signtitle = signtitle & "-" & sSong(i)
