@@ -586,37 +586,37 @@ Partial Public Class Form1
     Private Function CalcCoords(coords As String)
         Dim crds As String()
         crds = Split(coords)
-        Dim azi, ele As Double
-        Dim alti As Double
+        Dim z, x As Double
+        Dim y As Double
         Dim yaw As Integer
-        Dim azii, elei As String
+        Dim zText, xText As String
 
-        azi = (crds(0) / 1000)
-        ele = (crds(1) / 1000)
-        alti = (crds(2) / 1000)
+        z = (crds(0) / 1000)
+        x = (crds(1) / 1000)
+        y = (crds(2) / 1000)
         ' Yaw is divided by 10 and stored in an Integer, so any fraction is rounded away.
         yaw = (crds(3) / 10)
 
-        azi = Format(azi, "0.00")
-        ele = Format(ele, "0.00")
-        alti = Format(alti, "0.00")
+        z = Format(z, "0.00")
+        x = Format(x, "0.00")
+        y = Format(y, "0.00")
         yaw = Format(yaw, "0")
 
-        If azi < 0 Then
-            Dim azip As Double = azi * (-1)
+        If z < 0 Then
+            Dim south As Double = z * (-1)
             ' en-US formatting keeps a dot as the decimal separator on every machine culture.
-            azii = azip.ToString(New CultureInfo("en-US", False)) & "S"
+            zText = south.ToString(New CultureInfo("en-US", False)) & "S"
         Else
-            azii = azi.ToString(New CultureInfo("en-US", False)) & "N"
+            zText = z.ToString(New CultureInfo("en-US", False)) & "N"
         End If
 
-        If ele < 0 Then
-            elei = (ele * (-1)).ToString(New CultureInfo("en-US", False)) & "E"
+        If x < 0 Then
+            xText = (x * (-1)).ToString(New CultureInfo("en-US", False)) & "E"
         Else
-            elei = ele.ToString(New CultureInfo("en-US", False)) & "W"
+            xText = x.ToString(New CultureInfo("en-US", False)) & "W"
         End If
 
-        Return azii & " " & elei & " " & alti.ToString(New CultureInfo("en-US", False)) & "a" & " " & yaw.ToString
+        Return zText & " " & xText & " " & y.ToString(New CultureInfo("en-US", False)) & "a" & " " & yaw.ToString
 
     End Function
 

@@ -337,11 +337,11 @@ Partial Public Class Form1
 
             If IO.File.Exists(Application.StartupPath & "\BuildRights.txt") Then
 
-                Dim test As String()
-                test = System.IO.File.ReadAllLines(Application.StartupPath & "\BuildRights.txt")
+                Dim strList As String()
+                strList = System.IO.File.ReadAllLines(Application.StartupPath & "\BuildRights.txt")
                 'remove duplicates
-                test = test.Distinct.ToArray
-                System.IO.File.WriteAllLines(Application.StartupPath & "\BuildRights.txt", test)
+                strList = strList.Distinct.ToArray
+                System.IO.File.WriteAllLines(Application.StartupPath & "\BuildRights.txt", strList)
 
                 Dim lines As String() = System.IO.File.ReadAllLines(Application.StartupPath & "\BuildRights.txt")
                 Dim file As System.IO.StreamWriter
